@@ -1,0 +1,380 @@
+Imports System.Drawing.Printing
+Imports ADODB
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' The text is laid out inside the given rectangle with separate horizontal and vertical
+    ''' alignment.
+    ''' </summary>
+    Private Sub PrintString(ByVal E As PrintPageEventArgs, ByVal S As String, ByVal F As Font, ByVal B As SolidBrush, ByVal X As Integer, ByVal Y As Integer, ByVal W As Integer, ByVal H As Integer, ByVal XAlignment As StringAlignment, ByVal YAlignment As StringAlignment)
+        Dim NewStringFormat As New StringFormat
+        NewStringFormat.Alignment = XAlignment
+        NewStringFormat.LineAlignment = YAlignment
+        E.Graphics.DrawString(S, F, B, New Rectangle(X, Y, W, H), NewStringFormat)
+    End Sub
+    ''' <summary>
+    ''' FX defaults to DirectionVertical, which lays the text out top to bottom inside the
+    ''' rectangle.
+    ''' </summary>
+    Private Sub PrintString_H(ByVal E As PrintPageEventArgs, ByVal S As String, ByVal F As Font, ByVal B As SolidBrush, ByVal X As Integer, ByVal Y As Integer, ByVal W As Integer, ByVal H As Integer, ByVal XAlignment As StringAlignment, ByVal YAlignment As StringAlignment, Optional ByVal FX As StringFormatFlags = StringFormatFlags.DirectionVertical)
+        Dim NewStringFormat As New StringFormat
+        NewStringFormat.Alignment = XAlignment
+        NewStringFormat.LineAlignment = YAlignment
+        NewStringFormat.FormatFlags = FX
+        E.Graphics.DrawString(S, F, B, New Rectangle(X, Y, W, H), NewStringFormat)
+    End Sub
+
+    '---------------------------------------------------------------------------------------------------------------------------------------------------------------
+    Private Sub Button3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button3.Click
+        ' With EnableMetric set, margins entered in millimetres are converted to and from
+        ' hundredths of an inch.
+        PageSetupDialog1.EnableMetric = True
+        PageSetupDialog1.ShowDialog()
+
+    End Sub
+
+    Private Sub Button5_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button5.Click
+        PrintFanWei()
+        PrintDocument1.PrintController = New PrintControllerWithStatusDialog(PrintDocument1.PrintController)
+        PrintPreviewDialog1.WindowState = FormWindowState.Maximized
+        PrintPreviewDialog1.ShowDialog(Me)
+    End Sub
+
+    Private Sub PrintFanWei()
+        Dim i As Integer
+        Dim t As Integer
+        Dim s As Double
+        Dim Rec As Recordset
+
+        If RadioButton1.Checked = True Then
+            RecA.Open("select DISTINCT 页号 from mxz where 页号 mod 2=1 and 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
+            Rec = RecA
+            ' The static cursor makes RecordCount known up front. AbsolutePosition is 1-based,
+            ' hence the - 1. With no rows, pYe becomes an empty array.
+            ReDim pYe(Rec.RecordCount - 1)
+            Do Until Rec.EOF
+                pYe(Rec.AbsolutePosition - 1) = Rec.Fields("页号").Value
+                Rec.MoveNext()
+            Loop
+            Rec.Close()
+            Rec = Nothing
+        ElseIf RadioButton2.Checked = True Then
+            RecA.Open("select DISTINCT 页号 from mxz where 页号 mod 2=0 and 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
+            Rec = RecA
+            ReDim pYe(Rec.RecordCount - 1)
+            Do Until Rec.EOF
+                pYe(Rec.AbsolutePosition - 1) = Rec.Fields("页号").Value
+                Rec.MoveNext()
+            Loop
+            Rec.Close()
+            Rec = Nothing
+        ElseIf RadioButton4.Checked = True Then
+            RecA.Open("select DISTINCT 页号 from mxz where  单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
+            Rec = RecA
+            ReDim pYe(Rec.RecordCount - 1)
+            Do Until Rec.EOF
+                pYe(Rec.AbsolutePosition - 1) = Rec.Fields("页号").Value
+                Rec.MoveNext()
+            Loop
+            Rec.Close()
+            Rec = Nothing
+        ElseIf RadioButton3.Checked = True Then
+            ' Full-width comma and dash become ASCII and spaces are dropped, so "1，3－5" becomes
+            ' "1,3-5". That input yields pYe = {1, 3, 4, 5}.
+            TextBox4.Text = TextBox4.Text.Replace("，", ",").Replace("－", "-").Replace(" ", "")
+            t = 0
+            For i = 0 To TextBox4.Text.Split(",").Length - 1
+                ' A dash at position 0, such as "-5", is not a range and falls through to the
+                ' single-page branch.
+                If TextBox4.Text.Split(",")(i).IndexOf("-") > 0 Then
+                    ' Val gives 0 for non-numeric text. When the start is greater than the end,
+                    ' the loop adds nothing.
+                    For s = Val(TextBox4.Text.Split(",")(i).Split("-")(0)) To Val(TextBox4.Text.Split(",")(i).Split("-")(1)) Step 1
+                        ReDim Preserve pYe(t)
+                        pYe(t) = s
+                        t = t + 1
+                    Next
+                Else
+                    ReDim Preserve pYe(t)
+                    pYe(t) = TextBox4.Text.Split(",")(i)
+                    t = t + 1
+                End If
+            Next
+        End If
+
+        ' pYeHao indexes into pYe, not a page number. It is reset on every call so each preview or
+        ' print starts from the first selected page.
+        pYeHaoFrom = 0
+        pYeHaoTo = pYe.Length - 1
+        pYeHao = 0
+
+        ' The whole job takes its orientation from the first selected page only. 横向 means
+        ' landscape and anything else means portrait. An empty page list makes pYe(0) fail here.
+        If DBA.Execute("select 打印方向 from mxz where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & " and  页号=" & Val(pYe(pYeHao)) & "").Fields(0).Value = "横向" Then
+            PrintDocument1.DefaultPageSettings.Landscape = True
+        Else
+            PrintDocument1.DefaultPageSettings.Landscape = False
+        End If
+
+    End Sub
+
+    Private Sub DGV1_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV1.CellDoubleClick
+        ' Only cells whose flag was set when loaded toggle between 是 and 否. Columns 6 and 7 cycle
+        ' orientation and layout instead.
+        If DGV1(e.ColumnIndex, e.RowIndex).Tag = "是" Then
+            If DGV1(e.ColumnIndex, e.RowIndex).Value = "是" Then
+                DGV1(e.ColumnIndex, e.RowIndex).Value = "否"
+            Else
+                DGV1(e.ColumnIndex, e.RowIndex).Value = "是"
+            End If
+        Else
+            If e.ColumnIndex = 6 Then
+                If DGV1(e.ColumnIndex, e.RowIndex).Value = "纵向" Then
+                    DGV1(e.ColumnIndex, e.RowIndex).Value = "横向"
+                Else
+                    DGV1(e.ColumnIndex, e.RowIndex).Value = "纵向"
+                End If
+            ElseIf e.ColumnIndex = 7 Then
+                If DGV1(e.ColumnIndex, e.RowIndex).Value = "金额式" Then
+                    DGV1(e.ColumnIndex, e.RowIndex).Value = "数量金额式"
+                Else
+                    DGV1(e.ColumnIndex, e.RowIndex).Value = "金额式"
+                End If
+            End If
+        End If
+
+    End Sub
+
+    Private Sub ComboBox2_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboBox2.SelectedIndexChanged
+        ' The third "_"-separated part of the database name is taken as the year. A name with
+        ' fewer parts raises an error.
+        KJND = ComboBox2.Text.Split("_")(2)
+        DGV1.Rows.Clear()
+        Panel1.Visible = False
+    End Sub
+
+    Private Sub Button10_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button10.Click
+        Dim sSql, Fkmdm, Fkmmc, Fkmsx As String
+        Try
+            Fkmmc = ""
+            Fkmdm = ""
+            Fkmsx = ""
+            DB.ConnectionString = "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=" + TextBox2.Text.Trim + ";Pwd=" + TextBox3.Text.Trim + ";Initial Catalog=" + ComboBox2.Text + ";Data Source=" + TextBox1.Text.Trim
+            DB.Open()
+            ' Each count is 1 only when the table has an iyear column. The year filter below is
+            ' added only for the tables that have it.
+            Dim a2 As Integer = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[code]')").Fields(0).Value
+            Dim a1 As Integer = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[GL_accsum]')").Fields(0).Value
+            ' bend = 1 keeps leaf accounts only. DISTINCT collapses the many GL_accsum rows per
+            ' account into one.
+            sSql = "SELECT DISTINCT b.ccode,b.ccode_name,b.bdept ,b.bperson,b.bcus,b.bsup,b.bitem FROM GL_accsum as a left join code as b on(a.ccode=b.ccode ) where b.bend = 1 " & IIf(a1 = 1, " and a.iyear=" & KJND, "") & "" & IIf(a2 = 1, " and b.iyear=" & KJND, "") & " order by b.ccode"
+
+            RecB.Open(sSql, DB, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
+            Dim Rec As Recordset = RecB
+            DGV1.Rows.Clear()
+            ProgressBar1.Maximum = Rec.RecordCount
+            Do Until Rec.EOF
+                DGV1.Rows.Add()
+                Fkmmc = KMMC(Rec.Fields("ccode").Value)
+                ' The KMMC result must contain "§". Without it, Split(...)(1) raises an error that
+                ' the Catch turns into a message and closes the form.
+                Fkmdm = Split(Fkmmc, "§")(0)
+                Fkmsx = Split(Fkmmc, "§")(1)
+                DGV1(0, Rec.AbsolutePosition - 1).Value = Fkmdm & "(" & Rec.Fields("ccode").Value & ")"
+                ' The tag keeps the raw account code and the part after "§", joined again by "§".
+                DGV1(0, Rec.AbsolutePosition - 1).Tag = Rec.Fields("ccode").Value & "§" & Fkmsx
+
+                DGV1(1, Rec.AbsolutePosition - 1).Value = IIf(Rec.Fields("bdept").Value, "是", "")
+                ' The tag copies the initial flag so a double-click can tell which flag cells may
+                ' be toggled.
+                DGV1(1, Rec.AbsolutePosition - 1).Tag = IIf(Rec.Fields("bdept").Value, "是", "")
+                DGV1(2, Rec.AbsolutePosition - 1).Value = IIf(Rec.Fields("bperson").Value, "是", "")
+                DGV1(2, Rec.AbsolutePosition - 1).Tag = IIf(Rec.Fields("bperson").Value, "是", "")
+                DGV1(3, Rec.AbsolutePosition - 1).Value = IIf(Rec.Fields("bcus").Value, "是", "")
+                DGV1(3, Rec.AbsolutePosition - 1).Tag = IIf(Rec.Fields("bcus").Value, "是", "")
+                DGV1(4, Rec.AbsolutePosition - 1).Value = IIf(Rec.Fields("bsup").Value, "是", "")
+                DGV1(4, Rec.AbsolutePosition - 1).Tag = IIf(Rec.Fields("bsup").Value, "是", "")
+                DGV1(5, Rec.AbsolutePosition - 1).Value = IIf(Rec.Fields("bitem").Value, "是", "")
+                DGV1(5, Rec.AbsolutePosition - 1).Tag = IIf(Rec.Fields("bitem").Value, "是", "")
+
+                DGV1(6, Rec.AbsolutePosition - 1).Value = "纵向"
+                DGV1(7, Rec.AbsolutePosition - 1).Value = "金额式"
+
+                ProgressBar1.Value = Rec.AbsolutePosition
+                Rec.MoveNext()
+            Loop
+            Rec.Close()
+            Rec = Nothing
+            DB.Close()
+            Panel1.Visible = True
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Me.Close()
+        End Try
+    End Sub
+
+    Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboBox3.SelectedIndexChanged
+        Pkjnd = Val(ComboBox3.Text)
+        ' Val returns 0 for empty or non-numeric text, which disables every print control.
+        If Pkjnd <> 0 Then
+            RadioButton4.Checked = True
+            Label20.Text = "共有" & DBA.Execute("select count(*) from kmts where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "").Fields(0).Value & "会计科目，计"
+            Label20.Text &= DBA.Execute("select max(页号) from mxz where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "").Fields(0).Value & "页"
+            Button7.Enabled = True
+            Button3.Enabled = True
+            Button5.Enabled = True
+            Button6.Enabled = True
+            Button9.Enabled = True
+            GroupBox3.Enabled = True
+            GroupBox6.Enabled = True
+            GroupBox7.Enabled = True
+            GroupBox8.Enabled = True
+        Else
+            Label20.Text = ""
+            Button7.Enabled = False
+            Button3.Enabled = False
+            Button5.Enabled = False
+            Button6.Enabled = False
+            Button9.Enabled = False
+            GroupBox3.Enabled = False
+            GroupBox6.Enabled = False
+            GroupBox7.Enabled = False
+            GroupBox8.Enabled = False
+        End If
+    End Sub
+
+    Private Sub Button6_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button6.Click
+        PrintFanWei()
+        If PrintDialog1.ShowDialog(Me) = DialogResult.OK Then
+            PrintDocument1.Print()
+        End If
+    End Sub
+
+    Private Sub TextBox4_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles TextBox4.KeyUp
+        ' Typing in the range box selects the typed-range option.
+        RadioButton3.Checked = True
+    End Sub
+
+    Private Sub RadioButton3_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RadioButton3.CheckedChanged
+        ' Choosing another option clears the typed range so it is not reused later.
+        If RadioButton3.Checked = False Then
+            TextBox4.Text = ""
+        End If
+    End Sub
+
+    Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
+        Dim path As String = My.Computer.FileSystem.SpecialDirectories.ProgramFiles + "\Internet Explorer\iexplore.exe "
+        Dim URL As String = " tencent://message/?uin=10000001&&Site=My注册&&Menu=yes"
+        If My.Computer.FileSystem.FileExists(path) = True Then
+            Shell(path & URL, AppWinStyle.Hide)
+        End If
+    End Sub
+
+    Private Sub Button11_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button11.Click
+        ' Form2 gets a connection to the UFDATA_<unit>_<year> database built from the current
+        ' selection.
+        DB_ConnectionString = "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=" & TextBox2.Text.Trim & ";Pwd=" & TextBox3.Text.Trim & ";Initial Catalog=UFDATA_" & Pdwbm & "_" & Pkjnd & ";Data Source=" & TextBox1.Text.Trim
+        If Form2.ShowDialog() = DialogResult.OK Then
+            TextBox4.Text = pKeMuYeHao
+            RadioButton3.Checked = True
+            TextBox4.Focus()
+        End If
+    End Sub
+
+    Private Sub Button4_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button4.Click
+        MuLu()
+        ' The contents pages are numbered from 1, and pYeHaoTo here is the highest contents page,
+        ' not an index into pYe.
+        pYeHao = 1
+        pYeHaoTo = DBA.Execute("select max(页号) from MuLu where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "").Fields(0).Value
+        PrintPreviewDialog2.WindowState = FormWindowState.Maximized
+        PrintPreviewDialog2.ShowDialog(Me)
+    End Sub
+
+    Private Sub PrintDocument2_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDocument2.PrintPage
+        Dim MuLuItem As String
+        Dim jzs As String
+        Dim MuLuYeMa As String
+        Dim F As Font
+        Dim B As SolidBrush
+        Dim G As Graphics
+        Dim YeMaSz As SizeF
+        Dim MuLuItemSz As SizeF
+        Dim zs As Integer
+        Dim iHei As Integer
+        Dim rc As RectangleF
+
+        jzs = ""
+        Dim MuLuyzh As Integer = pYeHaoTo
+        rc = PrintDocument2.DefaultPageSettings.PrintableArea
+
+        zs = Val(TextBox17.Text)
+        iHei = (rc.Height - 100) / zs
+
+        Dim p As New Pen(Brushes.Black, 0.5)
+        F = New Font("黑体", 20)
+        B = Brushes.Black
+        G = e.Graphics
+        B = Brushes.LightGray
+        F = New Font("黑体", 30)
+        ' The watermark is drawn rotated by -15 degrees and the rotation is undone right after it,
+        ' so the title, footer and entries below print upright. Any drawing moved above the
+        ' reverse rotation would come out tilted.
+        G.RotateTransform(-15)
+        ' The registered text is used only when the key box matches. Otherwise the trial text is
+        ' printed.
+        If TextBox15.Text = sKey(False) Then
+            jzs = TextBox14.Text
+        Else
+            jzs = "未注册试用版"
+        End If
+        PrintString(e, jzs, F, B, -100, 600, 800, 100, StringAlignment.Center, StringAlignment.Center)
+
+        G.RotateTransform(15)
+        B = Brushes.Black
+        '--------------------------------------------------------------------
+
+        F = New Font("黑体", 20)
+        PrintString(e, "目    录", F, B, e.MarginBounds.X + 0, e.MarginBounds.Y + 0, e.MarginBounds.Width, 36, StringAlignment.Center, StringAlignment.Near)
+        F = New Font("宋体", Convert.ToSingle(TextBox22.Text))
+        PrintString(e, pYeHao & " / " & MuLuyzh, F, B, e.MarginBounds.X + 0, e.MarginBounds.Y + e.MarginBounds.Height, e.MarginBounds.Width, 36, StringAlignment.Center, StringAlignment.Near)
+
+        ' One query per contents page, sorted by page number and then level, so entries print in
+        ' book order.
+        Rec.Open("select * from mulu where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & " and 页号=" & CType(pYeHao, String) & " order by 单位编码,年度,页码,级次", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
+        p = New Pen(Brushes.Black, 1)
+        p.DashStyle = Drawing2D.DashStyle.Dot
+
+        Dim Rct0 As Recordset = Rec
+        Do Until Rct0.EOF
+            MuLuItem = Rct0.Fields("目录").Value
+            MuLuYeMa = Rct0.Fields("页码").Value
+            YeMaSz = G.MeasureString(MuLuItem, F)
+            MuLuItemSz = G.MeasureString(MuLuYeMa, F)
+            ' YeMaSz holds the width of the item text and MuLuItemSz the width of the page number,
+            ' so this dotted leader runs from the end of the item text to the start of the
+            ' right-aligned page number. It is drawn 10 units below the text top.
+            G.DrawLine(p, e.MarginBounds.X + YeMaSz.Width, e.MarginBounds.Y + 70 + zs * (Rct0.AbsolutePosition - 1), e.MarginBounds.X + e.MarginBounds.Width - MuLuItemSz.Width, e.MarginBounds.Y + 70 + zs * (Rct0.AbsolutePosition - 1))
+            ' Row n starts at MarginBounds.Y + 60 + zs * (n - 1). With zs = 30, the third row sits
+            ' 120 units below the top margin and its leader sits 130 units below it.
+            PrintString(e, MuLuItem, F, B, e.MarginBounds.X + 0, e.MarginBounds.Y + 60 + zs * (Rct0.AbsolutePosition - 1), e.MarginBounds.Width - 50, zs, StringAlignment.Near, StringAlignment.Near)
+            PrintString(e, MuLuYeMa, F, B, e.MarginBounds.X + 0, e.MarginBounds.Y + 60 + zs * (Rct0.AbsolutePosition - 1), e.MarginBounds.Width, zs, StringAlignment.Far, StringAlignment.Near)
+
+            Rct0.MoveNext()
+        Loop
+        Rct0.Close()
+        Rct0 = Nothing
+
+        G.Dispose()
+        ' Pages run from 1 to MuLuyzh. Setting HasMorePages asks for another PrintPage call with
+        ' the advanced pYeHao.
+        If pYeHao < MuLuyzh Then
+            pYeHao = pYeHao + 1
+            e.HasMorePages = True
+        Else
+            e.HasMorePages = False
+        End If
+    End Sub
+
+End Class
