@@ -215,7 +215,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ContextMenuStrip2_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ContextMenuStrip2_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip2.Opening
         Dim j As Integer
         j = 4
         If DGV1.SelectedRows(0).Cells(j).Tag = "" Then
@@ -229,7 +229,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub ContextMenuStrip3_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ContextMenuStrip3_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip3.Opening
         Dim j As Integer
         j = 3
         If DGV1.SelectedRows(0).Cells(j).Tag = "" Then
@@ -241,7 +241,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub ContextMenuStrip4_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ContextMenuStrip4_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip4.Opening
         Dim j As Integer
         j = 2
         If DGV1.SelectedRows(0).Cells(j).Tag = "" Then
@@ -265,7 +265,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub 供应商ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 供应商ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 供应商ToolStripMenuItem.Click
         Dim pJCA As String
         Dim i, j As Integer
         j = 4
@@ -284,7 +284,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub 客户ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 客户ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 客户ToolStripMenuItem.Click
         Dim pJCA As String
         Dim i, j As Integer
         j = 3
@@ -304,7 +304,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub 个人ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 个人ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 个人ToolStripMenuItem.Click
         Dim pJCA As String
         Dim i, j As Integer
 
@@ -326,7 +326,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub 部门ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 部门ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 部门ToolStripMenuItem.Click
         Dim pJCA As String
         Dim i, j As Integer
         j = 1
@@ -346,7 +346,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
 
         TextBox5.Text = "22"
         TextBox6.Text = "22"
@@ -410,7 +410,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub 样式式ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 样式式ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 样式式ToolStripMenuItem.Click
         Dim pJCA As String
         Dim i, j As Integer
         j = 7
@@ -428,7 +428,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub ContextMenuStrip6_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ContextMenuStrip6_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip6.Opening
 
         ContextMenuStrip6.Items.Item(0).Text = "将与选中项相同一级科目的打印方向设为<" & DGV1.SelectedRows(0).Cells(6).Value & ">"
 
@@ -437,7 +437,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub 方向ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 方向ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 方向ToolStripMenuItem.Click
         Dim pJCA As String
         Dim i, j As Integer
         j = 6
@@ -455,7 +455,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub ContextMenuStrip7_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ContextMenuStrip7_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip7.Opening
         ContextMenuStrip7.Items.Item(0).Text = "将与选中项相同一级科目的打印样式设为<" & DGV1.SelectedRows(0).Cells(7).Value & ">"
     End Sub
 
