@@ -214,6 +214,49 @@ Partial Public Class Form1
         End Try
     End Sub
 
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
+        ' Connects to the server's UFSystem catalog and lists its units as "<code> <name>".
+        Try
+            DB.ConnectionString = "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=" + TextBox2.Text.Trim + ";Pwd=" + TextBox3.Text.Trim + ";Initial Catalog=UFSystem;Data Source=" + TextBox1.Text.Trim
+            DB.Open()
+            RecB.Open("select cAcc_Id,cAcc_Name from UA_Account order by cAcc_Id", DB, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
+            ComboBox1.Items.Clear()
+            ComboBox2.Items.Clear()
+            Do Until RecB.EOF
+                ComboBox1.Items.Add(RecB.Fields("cAcc_Id").Value & " " & RecB.Fields("cAcc_Name").Value)
+                RecB.MoveNext()
+            Loop
+            RecB.Close()
+            DB.Close()
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboBox1.SelectedIndexChanged
+        ' Lists the chosen unit's years (9999 holds the unit's own settings) as its catalogs
+        ' UFDATA_<unit>_<year>.
+        Try
+            DB.ConnectionString = "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=" + TextBox2.Text.Trim + ";Pwd=" + TextBox3.Text.Trim + ";Initial Catalog=UFSystem;Data Source=" + TextBox1.Text.Trim
+            DB.Open()
+            Dim Cmd As New Command
+            Cmd.ActiveConnection = DB
+            Cmd.CommandType = CommandTypeEnum.adCmdText
+            Cmd.CommandText = "select DISTINCT iYear from UA_Account_sub where cAcc_Id=? and iYear<>9999 order by iYear"
+            Cmd.Parameters.Append(Cmd.CreateParameter("cAcc_Id", DataTypeEnum.adVarChar, ParameterDirectionEnum.adParamInput, 3, ComboBox1.Text.Substring(0, 3)))
+            Dim Rec As Recordset = Cmd.Execute()
+            ComboBox2.Items.Clear()
+            Do Until Rec.EOF
+                ComboBox2.Items.Add("UFDATA_" & ComboBox1.Text.Substring(0, 3) & "_" & Rec.Fields("iYear").Value)
+                Rec.MoveNext()
+            Loop
+            Rec.Close()
+            DB.Close()
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+
     Private Sub ComboBox3_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ComboBox3.SelectedIndexChanged
         Pkjnd = Val(ComboBox3.Text)
         ' Val returns 0 for empty or non-numeric text, which disables every print control.

@@ -79,8 +79,9 @@ Public Class Connection
 
     ''' <summary>
     ''' Turns what SQLite lacks into its own terms, outside quoted literals: T-SQL's iyear probe on
-    ''' syscolumns, [catalog].[dbo].[table], isnull(a, b) and DAY(d); Jet's a mod b and left(x, n);
-    ''' and + joining strings (every + in the program's SQL joins strings).
+    ''' syscolumns, [catalog].[dbo].[table], isnull(a, b), DAY(d) and a number run into the next
+    ''' word ("2015order"); Jet's a mod b and left(x, n); and + joining strings (every + in the
+    ''' program's SQL joins strings).
     ''' </summary>
     Friend Shared Function Translate(ByVal Sql As String) As String
         Sql = Regex.Replace(Sql, "select\s+count\(1\)\s+from\s+syscolumns\s+where\s+\[name\]\s*=\s*'(\w+)'\s+and\s+\[id\]\s*=\s*object_id\('\[?(\w+)\]?'\)",
@@ -92,6 +93,7 @@ Public Class Connection
             P = Regex.Replace(P, "\bleft\s*\(([^,()]+),", "substr($1,1,", RegexOptions.IgnoreCase)
             P = Regex.Replace(P, "\bmod\b", "%", RegexOptions.IgnoreCase)
             P = P.Replace("+", "||")
+            P = Regex.Replace(P, "(?<![\w.])(\d+)(?=[A-Za-z])", "$1 ")
             Parts(i) = Regex.Replace(P, "\bday\s*\(([^()]+)\)", "cast(strftime('%d',$1) as integer)", RegexOptions.IgnoreCase)
         Next
         Return String.Join("'", Parts)
