@@ -361,7 +361,6 @@ Partial Public Class Form1
         pBiaoTi = ""
         pKeMuMingCheng = ""
         pFuZhuMingCheng = ""
-        g.Dispose()
         ' Pages run from the current index through pYeHaoTo inclusive.
         If pYeHao < pYeHaoTo Then
             pYeHao = pYeHao + 1

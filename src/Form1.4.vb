@@ -36,7 +36,8 @@ Partial Public Class Form1
 
     Private Sub Button5_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button5.Click
         PrintFanWei()
-        PrintDocument1.PrintController = New PrintControllerWithStatusDialog(PrintDocument1.PrintController)
+        ' Mono keeps a preview's pages from one showing to the next: make them anew.
+        PrintPreviewDialog1.PrintPreviewControl.InvalidatePreview()
         PrintPreviewDialog1.WindowState = FormWindowState.Maximized
         PrintPreviewDialog1.ShowDialog(Me)
     End Sub
@@ -290,6 +291,8 @@ Partial Public Class Form1
     Private Sub Button6_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button6.Click
         PrintFanWei()
         If PrintDialog1.ShowDialog(Me) = DialogResult.OK Then
+            ' Under Mono a preview leaves its own controller on the document: print to the printer.
+            PrintDocument1.PrintController = New StandardPrintController
             PrintDocument1.Print()
         End If
     End Sub
@@ -331,6 +334,8 @@ Partial Public Class Form1
         ' not an index into pYe.
         pYeHao = 1
         pYeHaoTo = DBA.Execute("select max(页号) from MuLu where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "").Fields(0).Value
+        ' Mono keeps a preview's pages from one showing to the next: make them anew.
+        PrintPreviewDialog2.PrintPreviewControl.InvalidatePreview()
         PrintPreviewDialog2.WindowState = FormWindowState.Maximized
         PrintPreviewDialog2.ShowDialog(Me)
     End Sub
@@ -409,7 +414,6 @@ Partial Public Class Form1
         Rct0.Close()
         Rct0 = Nothing
 
-        G.Dispose()
         ' Pages run from 1 to MuLuyzh. Setting HasMorePages asks for another PrintPage call with
         ' the advanced pYeHao.
         If pYeHao < MuLuyzh Then

@@ -172,6 +172,8 @@ Partial Public Class Form1
             pYeHao = 1
             pYeHaoTo = DBA.Execute("select max(页号) from MuLu where 单位编码='" & SqlText(Pdwbm) & "' and 年度=" & Pkjnd & "").Fields(0).Value
 
+            ' Under Mono a preview leaves its own controller on the document: print to the printer.
+            PrintDocument2.PrintController = New StandardPrintController
             PrintDocument2.Print()
         End If
     End Sub

@@ -58,6 +58,28 @@ Public MustInherit Class FormTest
         Return F
     End Function
 
+    Protected Shared Sub DoubleClick(ByVal F As Form1, ByVal Column As Integer, ByVal Row As Integer)
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.DGV1, {New DataGridViewCellEventArgs(Column, Row)})
+    End Sub
+
+    ''' <summary>The text of the next PDF that the printer stand-in (cups-pdf) writes.</summary>
+    Protected Shared Function NextPrintout(ByVal Print As Action) As String
+        Dim Pdfs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim Before As New HashSet(Of String)(If(Directory.Exists(Pdfs), Directory.GetFiles(Pdfs), {}))
+        Print()
+        For i As Integer = 1 To 300
+            Threading.Thread.Sleep(100)
+            Dim Pdf As String = If(Directory.Exists(Pdfs), Directory.GetFiles(Pdfs, "*.pdf").FirstOrDefault(Function(N) Not Before.Contains(N)), Nothing)
+            If Pdf IsNot Nothing Then
+                Threading.Thread.Sleep(500)
+                Using P As Process = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & Pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                    Return P.StandardOutput.ReadToEnd()
+                End Using
+            End If
+        Next
+        Throw New TimeoutException("no PDF from the printer")
+    End Function
+
     Protected Shared Function Query(ByVal Sql As String) As List(Of String)
         Dim Result As New List(Of String)
         Dim R As ADODB.Recordset = Module1.DBA.Execute(Sql)
@@ -68,8 +90,14 @@ Public MustInherit Class FormTest
         Return Result
     End Function
 
+    ''' <summary>The pages that a preview shows, once it has made them.</summary>
+    Protected Shared Function PreviewPages(ByVal D As PrintPreviewDialog) As Drawing.Printing.PreviewPageInfo()
+        Return GetType(PrintPreviewControl).GetField("page_infos", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(D.PrintPreviewControl)
+    End Function
+
     Private Sub Closer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Closer.Tick
         For Each F As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If TypeOf F Is PrintPreviewDialog AndAlso PreviewPages(F) Is Nothing Then Continue For
             If F.Modal Then
                 Dim Text As Reflection.FieldInfo = F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Shown.Add(If(Text Is Nothing, F.Text, CStr(Text.GetValue(F))))

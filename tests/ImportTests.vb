@@ -1,10 +1,6 @@
 Public Class ImportTests
     Inherits FormTest
 
-    Private Shared Sub DoubleClick(ByVal F As Form1, ByVal Column As Integer, ByVal Row As Integer)
-        GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.DGV1, {New DataGridViewCellEventArgs(Column, Row)})
-    End Sub
-
     Private Shared Function Column(ByVal F As Form1, ByVal Index As Integer) As String()
         Return F.DGV1.Rows.Cast(Of DataGridViewRow)().Select(Function(R) CStr(R.Cells(Index).Value)).ToArray()
     End Function
