@@ -29,7 +29,8 @@ Public Class Recordset
         Conn = ActiveConnection
         Names.Clear() : Rows.Clear() : RowIds.Clear() : Edited.Clear()
         Pos = 0
-        Using Reader As SqliteDataReader = Cmd.ExecuteReader()
+        ' A statement that returns no rows runs and leaves the Recordset closed.
+        Using Owned As SqliteCommand = Cmd, Reader As SqliteDataReader = Cmd.ExecuteReader()
             If Reader.FieldCount = 0 Then Return
             Dim First As Integer = If(Table Is Nothing, 0, 1)
             For i As Integer = First To Reader.FieldCount - 1
@@ -42,7 +43,6 @@ Public Class Recordset
                 Rows.Add(Row.Skip(First).ToArray())
             End While
         End Using
-        Cmd.Dispose()
         IsOpen = True
     End Sub
 
