@@ -11,6 +11,13 @@ Partial Public Class Form1
         Dim NewStringFormat As New StringFormat
         NewStringFormat.Alignment = XAlignment
         NewStringFormat.LineAlignment = YAlignment
+        ' Mono's printer Graphics places text in points, sizes fonts at screen dpi and clips it all away: draw in points there.
+        If E.Graphics.VisibleClipBounds.IsEmpty Then
+            E.Graphics.PageUnit = GraphicsUnit.Point
+            E.Graphics.DrawString(S, New Font(F.FontFamily, F.SizeInPoints, F.Style, GraphicsUnit.World), B, New RectangleF(X * 0.72F, Y * 0.72F, W * 0.72F, H * 0.72F), NewStringFormat)
+            E.Graphics.PageUnit = GraphicsUnit.Display
+            Return
+        End If
         E.Graphics.DrawString(S, F, B, New Rectangle(X, Y, W, H), NewStringFormat)
     End Sub
     ''' <summary>

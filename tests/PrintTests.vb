@@ -145,9 +145,11 @@ Public Class PrintTests
         F.Button5.PerformClick()
         Dim Text As String = NextPrintout(Sub() F.Button6.PerformClick())
         Assert.Equal({"", "Print"}, Shown)
-        ' Mono's printer draws no text laid out in a rectangle: the titles and the watermark show.
         Assert.Equal(2, Text.Split(ChrW(12)).Length - 1)
         Assert.Matches("库存现金明细账(.|\n)*原材料明细账", Text)
+        Assert.Contains("提取现金", Text)
+        Assert.Contains("5,000.00", Text)
+        Assert.Contains("页号：7 / 14", Text)
         Assert.Contains("未", Text)
         Assert.Contains("版", Text)
     End Sub
@@ -182,8 +184,8 @@ Public Class PrintTests
         Answer = DialogResult.Yes
         Dim Text As String = NextPrintout(Sub() F.Button8.PerformClick())
         Assert.Equal({"", "确实要打印『示范公司』的明细账目录吗"}, Shown)
-        ' Mono's printer draws no text laid out in a rectangle, which is all the contents' text.
         Assert.Equal(3, Text.Split(ChrW(12)).Length - 1)
+        Assert.Matches("应收账款\(1122\) +4\n", Text)
     End Sub
 
     <Fact>
