@@ -47,6 +47,9 @@ Partial Public Class Form1
 
 
     Private Sub TabPage3_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabPage3.Enter
+        ' Mono raises Enter again on each click inside the page: fill the lists once each time the page is selected.
+        If TabPage3.Tag IsNot Nothing Then Exit Sub
+        TabPage3.Tag = True
         RecA.Open("select * from dwmc  order by 单位编码", DBA, 3, 3)
         With RecA
             Y = False
@@ -64,6 +67,9 @@ Partial Public Class Form1
             .Close()
         End With
         Y = True
+    End Sub
+    Private Sub TabControl1_Deselected(ByVal sender As Object, ByVal e As TabControlEventArgs) Handles TabControl1.Deselected
+        TabPage3.Tag = Nothing
     End Sub
     Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         DBA.Close()

@@ -44,6 +44,15 @@ Public Class PrintTests
         Assert.Equal({"0000"}, F.ComboBox3.Items.Cast(Of String)())
         Assert.Equal("", F.Label20.Text)
         Assert.False(F.GroupBox3.Enabled OrElse F.GroupBox6.Enabled OrElse F.GroupBox7.Enabled OrElse F.GroupBox8.Enabled OrElse F.Button7.Enabled)
+
+        ' Mono raises the page's Enter again as each click inside it selects a control: the choice stays.
+        F.ComboBox4.SelectedIndex = 0
+        Choose(F, F.RadioButton3, "2,7")
+        F.RadioButton3.Select()
+        F.Button5.Select()
+        Assert.Equal("001 示范公司", F.ComboBox4.Text)
+        Assert.True(F.RadioButton3.Checked)
+        Assert.Equal("2,7", F.TextBox4.Text)
     End Sub
 
     <Fact>
