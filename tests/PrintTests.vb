@@ -164,6 +164,19 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub LargeAmountsKeepTheirCentsThroughImportAndPrint()
+        File.AppendAllText(Path.Combine(Server, "UFDATA_001_2015.sql"), "insert into GL_accvouch values (2015, '1001', 3, '2015-03-10', '记', 4, 1, '大额收款', 0, 2345678.91, 0, 0, null, 1, null, null, null, null, null, null);")
+        Dim F As Form1 = ImportAndChoose()
+        Choose(F, F.RadioButton3, "3")
+        F.Button5.PerformClick()
+        Dim Text As String = NextPrintout(Sub() F.Button6.PerformClick())
+        ' The line, its running balance, 3月份月计 and 3月份累计, each to the cent.
+        Assert.Matches("大额收款 +2,345,678.91 +借 +2,352,878.91", Text)
+        Assert.Contains("2,346,178.91", Text)
+        Assert.Contains("2,349,178.91", Text)
+    End Sub
+
+    <Fact>
     Public Sub PageSetupMarginsReachThePrintoutAndLoadIni()
         Dim F As Form1 = ImportAndChoose()
         Assert.Equal(New Drawing.Printing.Margins(50, 50, 50, 50), F.PrintDocument1.DefaultPageSettings.Margins)

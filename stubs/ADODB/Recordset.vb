@@ -39,6 +39,10 @@ Public Class Recordset
             While Reader.Read()
                 Dim Row(Reader.FieldCount - 1) As Object
                 Reader.GetValues(Row)
+                ' Mono.Data.Sqlite gives a REAL column as a Single; ADO gives a double with its full value.
+                For i As Integer = 0 To Row.Length - 1
+                    If TypeOf Row(i) Is Single Then Row(i) = Reader.GetDouble(i)
+                Next
                 If Table IsNot Nothing Then RowIds.Add(CLng(Row(0)))
                 Rows.Add(Row.Skip(First).ToArray())
             End While
