@@ -364,17 +364,20 @@ Partial Public Class Form1
         ' Pages run from the current index through pYeHaoTo inclusive.
         If pYeHao < pYeHaoTo Then
             pYeHao = pYeHao + 1
-            ' The next page's orientation is read from its own mxz row. Any value other than 横向
-            ' means portrait.
-            If DBA.Execute("select 打印方向 from mxz where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & " and  页号=" & pYe(pYeHao) & "").Fields(0).Value = "横向" Then
-                e.PageSettings.Landscape = True
-            Else
-                e.PageSettings.Landscape = False
-            End If
             e.HasMorePages = True
         Else
             e.HasMorePages = False
         End If
 
+    End Sub
+
+    Private Sub PrintDocument1_QueryPageSettings(ByVal sender As Object, ByVal e As QueryPageSettingsEventArgs) Handles PrintDocument1.QueryPageSettings
+        ' Before each page starts, its orientation is read from its own mxz row. Any value other
+        ' than 横向 means portrait.
+        If DBA.Execute("select 打印方向 from mxz where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & " and  页号=" & pYe(pYeHao) & "").Fields(0).Value = "横向" Then
+            e.PageSettings.Landscape = True
+        Else
+            e.PageSettings.Landscape = False
+        End If
     End Sub
 End Class

@@ -134,17 +134,17 @@ Public Class PrintTests
     End Sub
 
     <Fact>
-    Public Sub PreviewLaysThePagesOutInTheFirstChosenPagesOrientation()
+    Public Sub PreviewLaysEachPageOutInItsOwnOrientation()
         Dim F As Form1 = ImportAndChoose()
         Dim Pages As New List(Of Drawing.Bitmap)
         WhenShown = Sub(D) Pages.AddRange(PreviewPages(D).Select(Function(P) New Drawing.Bitmap(P.Image)))
-        Choose(F, F.RadioButton3, "7-8")
+        Choose(F, F.RadioButton3, "6-8")
         F.Button5.PerformClick()
-        Choose(F, F.RadioButton3, "6")
+        Choose(F, F.RadioButton3, "8,6")
         F.Button5.PerformClick()
         ' The header's top line ends at the right margin: 777 on a portrait page, past it on a landscape one.
-        Assert.Equal({True, True, False}, Pages.Select(Function(P) P.GetPixel(800, 150).R < 80))
-        Assert.True(Pages(2).GetPixel(770, 150).R < 80)
+        Assert.Equal({False, True, True, True, False}, Pages.Select(Function(P) P.GetPixel(800, 150).R < 80))
+        Assert.True(Pages(0).GetPixel(770, 150).R < 80)
     End Sub
 
     <Fact>
