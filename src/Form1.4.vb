@@ -43,6 +43,7 @@ Partial Public Class Form1
 
     Private Sub Button5_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button5.Click
         PrintFanWei()
+        If pYeHaoTo < 0 Then Exit Sub
         ' Mono keeps a preview's pages from one showing to the next: make them anew.
         PrintPreviewDialog1.PrintPreviewControl.InvalidatePreview()
         PrintPreviewDialog1.WindowState = FormWindowState.Maximized
@@ -117,9 +118,15 @@ Partial Public Class Form1
         pYeHaoTo = pYe.Length - 1
         pYeHao = 0
 
-        ' The whole job takes its orientation from the first selected page only. 横向 means
-        ' landscape and anything else means portrait. An empty page list makes pYe(0) fail here.
-        If DBA.Execute("select 打印方向 from mxz where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & " and  页号=" & Val(pYe(pYeHao)) & "").Fields(0).Value = "横向" Then
+        ' The job's default orientation comes from the first selected page; each page then takes
+        ' its own in PrintDocument1_QueryPageSettings. 横向 means landscape and anything else means
+        ' portrait. An empty page list, or a first page that the year does not have, leaves
+        ' pYeHaoTo at -1: there is nothing to print.
+        If pYeHaoTo >= 0 Then Rec = DBA.Execute("select 打印方向 from mxz where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & " and  页号=" & Val(pYe(pYeHao)) & "")
+        If pYeHaoTo < 0 OrElse Rec.EOF Then
+            pYeHaoTo = -1
+            MsgBox("没有可打印的账页")
+        ElseIf Rec.Fields(0).Value = "横向" Then
             PrintDocument1.DefaultPageSettings.Landscape = True
         Else
             PrintDocument1.DefaultPageSettings.Landscape = False
@@ -297,6 +304,7 @@ Partial Public Class Form1
 
     Private Sub Button6_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button6.Click
         PrintFanWei()
+        If pYeHaoTo < 0 Then Exit Sub
         If PrintDialog1.ShowDialog(Me) = DialogResult.OK Then
             ' Under Mono a preview leaves its own controller on the document: print to the printer.
             PrintDocument1.PrintController = New StandardPrintController
@@ -340,7 +348,7 @@ Partial Public Class Form1
         ' The contents pages are numbered from 1, and pYeHaoTo here is the highest contents page,
         ' not an index into pYe.
         pYeHao = 1
-        pYeHaoTo = DBA.Execute("select max(页号) from MuLu where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "").Fields(0).Value
+        pYeHaoTo = Val(DBA.Execute("select max(页号) from MuLu where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "").Fields(0).Value & "")
         ' Mono keeps a preview's pages from one showing to the next: make them anew.
         PrintPreviewDialog2.PrintPreviewControl.InvalidatePreview()
         PrintPreviewDialog2.WindowState = FormWindowState.Maximized

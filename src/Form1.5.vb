@@ -62,11 +62,13 @@ Partial Public Class Form1
             .Close()
         End With
 
-        For x = 0 To MuLuArr.GetLength(1) - 1
+        If j > 0 Then
+            For x = 0 To MuLuArr.GetLength(1) - 1
 
 
-            DBA.Execute("insert into MuLu (单位编码,年度,级次,页号,目录,页码) values('" & SqlText(Pdwbm) & "'," & Pkjnd & ",1,0,'" & SqlText(MuLuArr(0, x)) & "'," & MuLuArr(1, x) & ")")
-        Next
+                DBA.Execute("insert into MuLu (单位编码,年度,级次,页号,目录,页码) values('" & SqlText(Pdwbm) & "'," & Pkjnd & ",1,0,'" & SqlText(MuLuArr(0, x)) & "'," & MuLuArr(1, x) & ")")
+            Next
+        End If
 
         str = "select  科目名称,起页码 from kmts where 一级科目+'('+科目编码+')'<>科目名称 and 单位编码='" & SqlText(Pdwbm) & "' and 年度=" & Pkjnd & " order by 起页码 "
 
@@ -170,7 +172,7 @@ Partial Public Class Form1
 
         If MsgBox("确实要打印『" & ComboBox4.Text.Split(" ")(1) & "』的明细账目录吗", vbYesNo) = vbYes Then
             pYeHao = 1
-            pYeHaoTo = DBA.Execute("select max(页号) from MuLu where 单位编码='" & SqlText(Pdwbm) & "' and 年度=" & Pkjnd & "").Fields(0).Value
+            pYeHaoTo = Val(DBA.Execute("select max(页号) from MuLu where 单位编码='" & SqlText(Pdwbm) & "' and 年度=" & Pkjnd & "").Fields(0).Value & "")
 
             ' Under Mono a preview leaves its own controller on the document: print to the printer.
             PrintDocument2.PrintController = New StandardPrintController

@@ -43,7 +43,7 @@ Public Class Form2
             .Close()
         End With
         ' Drops the leading § so Split gives exactly one entry per item.
-        CheckedListBox1.Tag = CheckedListBox1.Tag.ToString.Substring(1)
+        CheckedListBox1.Tag = CheckedListBox1.Tag.ToString.TrimStart("§"c)
     End Sub
 
     Private Sub CheckedListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckedListBox1.SelectedIndexChanged

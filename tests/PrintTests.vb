@@ -96,6 +96,34 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub AYearWithoutPagesOrAMissingFirstPageHasNothingToPrint()
+        Dim F As Form1 = ImportAndChoose()
+        Module1.DBA.Execute("insert into kjnd values ('001', 2016, '2016.01-2016.12')")
+        F.TabControl1.SelectedIndex = 0
+        F.TabControl1.SelectedIndex = 2
+        Application.DoEvents()
+        Assert.Equal("2016", F.ComboBox3.Text)
+        F.Button5.PerformClick()
+        F.Button6.PerformClick()
+        Dim Items As Integer = -1
+        WhenShown = Sub(D)
+                        If TypeOf D Is Form2 Then Items = CType(D, Form2).CheckedListBox1.Items.Count
+                    End Sub
+        F.Button11.PerformClick()
+        Assert.Equal(0, Items)
+        F.Button4.PerformClick()
+        Assert.Empty(Query("select * from MuLu"))
+        Answer = DialogResult.Yes
+        Assert.Matches("1 ?/ ?0", NextPrintout(Sub() F.Button8.PerformClick()))
+        Answer = DialogResult.OK
+
+        F.ComboBox3.SelectedIndex = 0
+        Choose(F, F.RadioButton3, "99")
+        F.Button5.PerformClick()
+        Assert.Equal({"没有可打印的账页", "没有可打印的账页", "选择要打印的科目 ", "", "确实要打印『示范公司』的明细账目录吗", "没有可打印的账页"}, Shown)
+    End Sub
+
+    <Fact>
     Public Sub AccountsChosenInForm2BecomeAPageRange()
         Dim F As Form1 = ImportAndChoose()
         Dim Items As String() = Nothing
@@ -150,12 +178,12 @@ Public Class PrintTests
     <Fact>
     Public Sub PrintWritesTheChosenLedgerPages()
         Dim F As Form1 = ImportAndChoose()
-        Choose(F, F.RadioButton3, "2,7")
+        Choose(F, F.RadioButton3, "7,2")
         F.Button5.PerformClick()
         Dim Text As String = NextPrintout(Sub() F.Button6.PerformClick())
         Assert.Equal({"", "Print"}, Shown)
         Assert.Equal(2, Text.Split(ChrW(12)).Length - 1)
-        Assert.Matches("库存现金明细账(.|\n)*原材料明细账", Text)
+        Assert.Matches("原材料明细账(.|\n)*库存现金明细账", Text)
         Assert.Contains("提取现金", Text)
         Assert.Contains("5,000.00", Text)
         Assert.Contains("页号：7 / 14", Text)
