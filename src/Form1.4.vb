@@ -136,7 +136,8 @@ Partial Public Class Form1
 
     Private Sub DGV1_CellDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles DGV1.CellDoubleClick
         ' Only cells whose flag was set when loaded toggle between 是 and 否. Columns 6 and 7 cycle
-        ' orientation and layout instead.
+        ' orientation and layout instead. A header's index is -1: it has no cell to change.
+        If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
         If DGV1(e.ColumnIndex, e.RowIndex).Tag = "是" Then
             If DGV1(e.ColumnIndex, e.RowIndex).Value = "是" Then
                 DGV1(e.ColumnIndex, e.RowIndex).Value = "否"
