@@ -50,6 +50,12 @@ Public Class Form2
         Call AnNiu()
     End Sub
 
+    Private Sub CheckedListBox1_ItemCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles CheckedListBox1.ItemCheck
+        ' A tick by keyboard or on the selected item changes no selection. The item takes its new
+        ' state only after this event, so the refresh comes once it has.
+        BeginInvoke(New MethodInvoker(AddressOf AnNiu))
+    End Sub
+
     ''' <summary>
     ''' 对各控件根据选择状态做出相应的动作
     ''' </summary> 
@@ -101,9 +107,9 @@ Public Class Form2
                 S &= "," & CheckedListBox1.Tag.ToString.Split("§")(i)
             End If
         Next
-        S = S.Substring(1)
 
         If S.Length > 0 Then
+            S = S.Substring(1)
 
             '将位置上相邻的页码范围用连字符连起来
             Dim j As Integer = 0
@@ -122,7 +128,10 @@ Public Class Form2
             For i As Integer = 0 To S.Split(",").Length - 1
                 ' A single-page range "8-8" becomes "8", so the example ends as "1-6,8".
                 If S.Split(",")(i).Split("-")(0) = S.Split(",")(i).Split("-")(1) Then
-                    S = S.Replace(S.Split(",")(i), S.Split(",")(i).Split("-")(0))
+                    ' Only this entry changes: "3-3" also stands inside a later "13-30".
+                    Dim Parts() As String = S.Split(",")
+                    Parts(i) = Parts(i).Split("-")(0)
+                    S = String.Join(",", Parts)
                 End If
             Next
 

@@ -140,8 +140,7 @@ Public Class PrintTests
                         Choice.选择与选中项类似科目ToolStripMenuItem.PerformClick()
                         Choice.CheckedListBox1.SetItemChecked(0, True)
                         Choice.CheckedListBox1.SetItemChecked(4, True)
-                        Choice.Button5.PerformClick()
-                        Choice.Button5.PerformClick()
+                        Application.DoEvents()
                         Labels.Add(Choice.Label1.Text)
                         Choice.Button1.PerformClick()
                     End Sub
@@ -159,6 +158,27 @@ Public Class PrintTests
         F.Button11.PerformClick()
         Assert.Equal("", Module1.pKeMuYeHao)
         Assert.Equal("1-6,8", F.TextBox4.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ASinglePageRangeLeavesALaterRangeThatHoldsItsTextAlone()
+        Dim F As Form1 = LoadAccounts()
+        DoubleClick(F, 6, 2)
+        DoubleClick(F, 6, 4)
+        F.TextBox8.Text = "40"
+        F.TextBox20.Text = "1"
+        F.Button2.PerformClick()
+        F.TabControl1.SelectedIndex = 2
+        Application.DoEvents()
+        WhenShown = Sub(D)
+                        Dim Choice As Form2 = D
+                        Choice.CheckedListBox1.SetItemChecked(0, True)
+                        Choice.CheckedListBox1.SetItemChecked(5, True)
+                        Application.DoEvents()
+                        Choice.Button1.PerformClick()
+                    End Sub
+        F.Button11.PerformClick()
+        Assert.Equal("1,11-13", F.TextBox4.Text)
     End Sub
 
     <Fact>
