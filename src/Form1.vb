@@ -419,7 +419,10 @@ Partial Public Class Form1
         MsgBox("数据导入完成！", MsgBoxStyle.OkOnly)
         Exit Sub
 makeerr:
-
+        ' What the failed step left open is closed, so that the next import can open it again.
+        If Rec.State = ADODB.ObjectStateEnum.adStateOpen Then Rec.Close()
+        If RecA.State = ADODB.ObjectStateEnum.adStateOpen Then RecA.Close()
+        If DB.State = ADODB.ObjectStateEnum.adStateOpen Then DB.Close()
         Panel2.Visible = False
         MsgBox(Err.Description & vbLf & "可能需要您退出重新进入，很报歉给您带来不便 ", MsgBoxStyle.OkOnly)
     End Sub

@@ -57,6 +57,12 @@ Public Class Connection
         Trans = Nothing
     End Sub
 
+    Public ReadOnly Property State As Integer
+        Get
+            Return If(Native Is Nothing, 0, adStateOpen)
+        End Get
+    End Property
+
     Public Function Execute(ByVal CommandText As String) As Recordset
         Dim Result As New Recordset
         Result.Open(CommandText, Me, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)

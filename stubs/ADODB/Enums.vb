@@ -18,6 +18,10 @@ Public Module ParameterDirectionEnum
     Public Const adParamInput As Integer = 1
 End Module
 
+Public Module ObjectStateEnum
+    Public Const adStateOpen As Integer = 1
+End Module
+
 Public Module DataTypeEnum
     Public Const adVarChar As Integer = 200
 End Module

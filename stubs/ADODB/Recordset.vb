@@ -55,6 +55,12 @@ Public Class Recordset
         IsOpen = False
     End Sub
 
+    Public ReadOnly Property State As Integer
+        Get
+            Return If(IsOpen, adStateOpen, 0)
+        End Get
+    End Property
+
     Public ReadOnly Property EOF As Boolean
         Get
             Return Pos >= Rows.Count
