@@ -374,7 +374,7 @@ Partial Public Class Form1
         rc = PrintDocument2.DefaultPageSettings.PrintableArea
 
         zs = Val(TextBox17.Text)
-        iHei = (rc.Height - 100) / zs
+        If zs <> 0 Then iHei = (rc.Height - 100) / zs
 
         Dim p As New Pen(Brushes.Black, 0.5)
         F = New Font("黑体", 20)
