@@ -208,7 +208,7 @@ Partial Public Class Form1
     Private Sub ContextMenuStrip1_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip1.Opening
         Dim j As Integer
         j = 5
-        If DGV1.SelectedRows(0).Cells(j).Tag = "" Then
+        If DGV1.SelectedRows.Count = 0 OrElse DGV1.SelectedRows(0).Cells(j).Tag = "" Then
             e.Cancel = True
 
         Else
@@ -222,7 +222,7 @@ Partial Public Class Form1
     Private Sub ContextMenuStrip2_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip2.Opening
         Dim j As Integer
         j = 4
-        If DGV1.SelectedRows(0).Cells(j).Tag = "" Then
+        If DGV1.SelectedRows.Count = 0 OrElse DGV1.SelectedRows(0).Cells(j).Tag = "" Then
             e.Cancel = True
 
         Else
@@ -236,7 +236,7 @@ Partial Public Class Form1
     Private Sub ContextMenuStrip3_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip3.Opening
         Dim j As Integer
         j = 3
-        If DGV1.SelectedRows(0).Cells(j).Tag = "" Then
+        If DGV1.SelectedRows.Count = 0 OrElse DGV1.SelectedRows(0).Cells(j).Tag = "" Then
             e.Cancel = True
 
         Else
@@ -248,7 +248,7 @@ Partial Public Class Form1
     Private Sub ContextMenuStrip4_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip4.Opening
         Dim j As Integer
         j = 2
-        If DGV1.SelectedRows(0).Cells(j).Tag = "" Then
+        If DGV1.SelectedRows.Count = 0 OrElse DGV1.SelectedRows(0).Cells(j).Tag = "" Then
             e.Cancel = True
 
         Else
@@ -260,7 +260,7 @@ Partial Public Class Form1
     Private Sub ContextMenuStrip5_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip5.Opening
         Dim j As Integer
         j = 1
-        If DGV1.SelectedRows(0).Cells(j).Tag = "" Then
+        If DGV1.SelectedRows.Count = 0 OrElse DGV1.SelectedRows(0).Cells(j).Tag = "" Then
             e.Cancel = True
 
         Else
@@ -433,6 +433,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ContextMenuStrip6_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip6.Opening
+        If DGV1.SelectedRows.Count = 0 Then e.Cancel = True : Exit Sub
 
         ContextMenuStrip6.Items.Item(0).Text = "将与选中项相同一级科目的打印方向设为<" & DGV1.SelectedRows(0).Cells(6).Value & ">"
 
@@ -460,6 +461,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ContextMenuStrip7_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip7.Opening
+        If DGV1.SelectedRows.Count = 0 Then e.Cancel = True : Exit Sub
         ContextMenuStrip7.Items.Item(0).Text = "将与选中项相同一级科目的打印样式设为<" & DGV1.SelectedRows(0).Cells(7).Value & ">"
     End Sub
 
