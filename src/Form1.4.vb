@@ -406,29 +406,26 @@ Partial Public Class Form1
 
         ' One query per contents page, sorted by page number and then level, so entries print in
         ' book order.
-        Rec.Open("select * from mulu where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & " and 页号=" & CType(pYeHao, String) & " order by 单位编码,年度,页码,级次", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
+        Rec.Open("select * from mulu where 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & " and 页号=" & pYeHao & " order by 单位编码,年度,页码,级次", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
         p = New Pen(Brushes.Black, 1)
         p.DashStyle = Drawing2D.DashStyle.Dot
 
-        Dim Rct0 As Recordset = Rec
-        Do Until Rct0.EOF
-            MuLuItem = Rct0.Fields("目录").Value
-            MuLuYeMa = Rct0.Fields("页码").Value
-            YeMaSz = G.MeasureString(MuLuItem, F)
-            MuLuItemSz = G.MeasureString(MuLuYeMa, F)
-            ' YeMaSz holds the width of the item text and MuLuItemSz the width of the page number,
-            ' so this dotted leader runs from the end of the item text to the start of the
+        Do Until Rec.EOF
+            MuLuItem = Rec.Fields("目录").Value
+            MuLuYeMa = Rec.Fields("页码").Value
+            MuLuItemSz = G.MeasureString(MuLuItem, F)
+            YeMaSz = G.MeasureString(MuLuYeMa, F)
+            ' The dotted leader runs from the end of the item text to the start of the
             ' right-aligned page number. It is drawn 10 units below the text top.
-            G.DrawLine(p, e.MarginBounds.X + YeMaSz.Width, e.MarginBounds.Y + 70 + zs * (Rct0.AbsolutePosition - 1), e.MarginBounds.X + e.MarginBounds.Width - MuLuItemSz.Width, e.MarginBounds.Y + 70 + zs * (Rct0.AbsolutePosition - 1))
+            G.DrawLine(p, e.MarginBounds.X + MuLuItemSz.Width, e.MarginBounds.Y + 70 + zs * (Rec.AbsolutePosition - 1), e.MarginBounds.X + e.MarginBounds.Width - YeMaSz.Width, e.MarginBounds.Y + 70 + zs * (Rec.AbsolutePosition - 1))
             ' Row n starts at MarginBounds.Y + 60 + zs * (n - 1). With zs = 30, the third row sits
             ' 120 units below the top margin and its leader sits 130 units below it.
-            PrintString(e, MuLuItem, F, B, e.MarginBounds.X + 0, e.MarginBounds.Y + 60 + zs * (Rct0.AbsolutePosition - 1), e.MarginBounds.Width - 50, zs, StringAlignment.Near, StringAlignment.Near)
-            PrintString(e, MuLuYeMa, F, B, e.MarginBounds.X + 0, e.MarginBounds.Y + 60 + zs * (Rct0.AbsolutePosition - 1), e.MarginBounds.Width, zs, StringAlignment.Far, StringAlignment.Near)
+            PrintString(e, MuLuItem, F, B, e.MarginBounds.X + 0, e.MarginBounds.Y + 60 + zs * (Rec.AbsolutePosition - 1), e.MarginBounds.Width - 50, zs, StringAlignment.Near, StringAlignment.Near)
+            PrintString(e, MuLuYeMa, F, B, e.MarginBounds.X + 0, e.MarginBounds.Y + 60 + zs * (Rec.AbsolutePosition - 1), e.MarginBounds.Width, zs, StringAlignment.Far, StringAlignment.Near)
 
-            Rct0.MoveNext()
+            Rec.MoveNext()
         Loop
-        Rct0.Close()
-        Rct0 = Nothing
+        Rec.Close()
 
         ' Pages run from 1 to MuLuyzh. Setting HasMorePages asks for another PrintPage call with
         ' the advanced pYeHao.
