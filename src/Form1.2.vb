@@ -50,7 +50,7 @@ Partial Public Class Form1
         ' Mono raises Enter again on each click inside the page: fill the lists once each time the page is selected.
         If TabPage3.Tag IsNot Nothing Then Exit Sub
         TabPage3.Tag = True
-        RecA.Open("select * from dwmc  order by 单位编码", DBA, 3, 3)
+        RecA.Open("select * from dwmc  order by 单位编码", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         With RecA
             Y = False
             ComboBox4.Items.Clear()
@@ -165,15 +165,15 @@ Partial Public Class Form1
         If tmpN = "" Then Exit Sub
         If Not IsNumeric(tmpN) Then Exit Sub
         DBA.BeginTrans()
-        RecA.Open("delete from kjnd where 单位编码='" + tmpS + "' and 会计年度=" + tmpN, DBA, 3, 3)
-        RecA.Open("delete from kmts where 单位编码='" + tmpS + "' and 年度=" + tmpN, DBA, 3, 3)
-        RecA.Open("delete from mxz where 单位编码='" + tmpS + "' and 年度=" + tmpN, DBA, 3, 3)
+        RecA.Open("delete from kjnd where 单位编码='" + tmpS + "' and 会计年度=" + tmpN, DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        RecA.Open("delete from kmts where 单位编码='" + tmpS + "' and 年度=" + tmpN, DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        RecA.Open("delete from mxz where 单位编码='" + tmpS + "' and 年度=" + tmpN, DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         If DBA.Execute("select count(*) from kjnd where 单位编码='" + tmpS + "'").Fields(0).Value = 0 Then
-            RecA.Open("delete from dwmc where 单位编码='" + tmpS + "'", DBA, 3, 3)
+            RecA.Open("delete from dwmc where 单位编码='" + tmpS + "'", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         End If
         DBA.CommitTrans()
 
-        RecA.Open("select * from dwmc  order by 单位编码", DBA, 3, 3)
+        RecA.Open("select * from dwmc  order by 单位编码", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         With RecA
             If .RecordCount > 0 Then
                 ComboBox4.Items.Clear()
@@ -198,7 +198,7 @@ Partial Public Class Form1
         '========================================================
         DB.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + My.Application.Info.DirectoryPath + "\U8Data.mdb"
         DB.Open()
-        Rec.Open("select 会计年度 from kjnd where 单位编码='" + ComboBox4.Text.Substring(0, 3).Replace("'", "''") + "'", DB, 3, 1)
+        Rec.Open("select 会计年度 from kjnd where 单位编码='" + ComboBox4.Text.Substring(0, 3).Replace("'", "''") + "'", DB, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
         With Rec
             If .RecordCount > 0 Then
                 ComboBox3.Items.Clear()
