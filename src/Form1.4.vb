@@ -366,19 +366,13 @@ Partial Public Class Form1
         Dim YeMaSz As SizeF
         Dim MuLuItemSz As SizeF
         Dim zs As Integer
-        Dim iHei As Integer
-        Dim rc As RectangleF
 
         jzs = ""
         Dim MuLuyzh As Integer = pYeHaoTo
-        rc = PrintDocument2.DefaultPageSettings.PrintableArea
 
         zs = Val(TextBox17.Text)
-        If zs <> 0 Then iHei = (rc.Height - 100) / zs
 
-        Dim p As New Pen(Brushes.Black, 0.5)
-        F = New Font("黑体", 20)
-        B = Brushes.Black
+        Dim p As Pen
         G = e.Graphics
         B = Brushes.LightGray
         F = New Font("黑体", 30)

@@ -20,16 +20,8 @@ Partial Public Class Form1
 
         Dim PageHao As Integer
         Dim j As Integer
-        Dim ZBHJGS, ZBYHS As Integer
+        Dim ZBYHS As Integer
         Dim MuLuArr(,) As Object
-        Dim pPageArea As RectangleF
-        pPageArea = PrintDocument2.DefaultPageSettings.PrintableArea
-        Dim pTopytoyx As Integer
-        pTopytoyx = pPageArea.Top + 100
-        Dim PageGrade As Integer = 1
-        PageHao = 1
-
-        ZBHJGS = Val(TextBox17.Text) '按纸张设置每样行数
         ZBYHS = Val(TextBox18.Text) '按纸张设置每样行数
 
         ReDim MuLuArr(1, 1)
@@ -138,8 +130,6 @@ Partial Public Class Form1
 
             .Close()
         End With
-
-        PageHao = PageHao + 1
     End Sub
 
     Function KMMC(ByVal KMDM As String) As String

@@ -8,7 +8,6 @@ Partial Public Class Form1
         Dim gr As Boolean
         Dim dw As Boolean
         Dim xm As Boolean
-        Dim xzbz As Boolean
         Dim fzbz As Boolean
         Dim kssj As Date
         Dim kms As String = ""
@@ -137,7 +136,6 @@ Partial Public Class Form1
                 Next
                 Rec.Open(strsql, DB, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockReadOnly)
                 Do While Not Rec.EOF
-                    mainsql(1) = ""
                     mainsql(1) = IIf(dw, Rec.Fields("部门").Value, "")
                     mainsql(1) = mainsql(1) & IIf(gr, IIf(Len(mainsql(1)) > 0, "\", "") & Rec.Fields("个人").Value, "")
                     mainsql(1) = mainsql(1) & IIf(xx, IIf(Len(mainsql(1)) > 0, "\", "") & Rec.Fields("客户").Value, "")
@@ -268,7 +266,6 @@ Partial Public Class Form1
 
             End If
 
-            xzbz = IIf(Rec.Fields("科目性质").Value = 0, False, True)
             mainsql(0) = "select '' 单位编码,'' 序号,'' 页号,ccode 科目编码, '' 个人,'' 年度,iperiod 月份,DAY(dbill_date) 日期,csign 记,ino_id 凭证号," & _
                         "cdigest 摘要,nd_s 借方数量,md 借方金额,nc_s 贷方数量,mc 贷方金额,'' 方向,0 余额 "
             mainsql(1) = "from gl_accvouch "

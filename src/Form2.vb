@@ -99,7 +99,6 @@ Public Class Form2
     ''' </summary>
     Private Function PrintFanWei() As String
         Dim S As String = ""
-        Dim S_A As String = ""
 
         '将所有选中的项集中到一个含页码信息的字符串中。
         For i As Integer = 0 To CheckedListBox1.Items.Count - 1
