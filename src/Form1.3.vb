@@ -16,7 +16,7 @@ Partial Public Class Form1
         Dim ppen As Pen
         Dim tmpS1 As String = ""
         Dim tmpInt2 As Integer
-        Dim tmpS3 As String = ""
+        Dim pSummary As String = ""
         tmpInt2 = 0
         g = e.Graphics
         ' Val turns non-numeric text into 0 and reads only leading digits, so "18px" gives 18.
@@ -142,11 +142,11 @@ Partial Public Class Form1
                     PrintString(e, Format(.Fields("月份").Value, "#"), pfont, psolidbrush, LieAX, Y2To, lieBX - LieAX, Hang_gao, StringAlignment.Center, StringAlignment.Center)
                     PrintString(e, Format(.Fields("日期").Value, "#"), pfont, psolidbrush, lieBX, Y2To, CHX - lieBX, Hang_gao, StringAlignment.Center, StringAlignment.Center)
                     PrintString(e, .Fields("凭证号").Value, pfont, psolidbrush, CHX, Y2To, CFX - CHX, Hang_gao, StringAlignment.Center, StringAlignment.Center)
-                    tmpS3 = .Fields("摘要").Value
+                    pSummary = .Fields("摘要").Value
                     ' The summary is centred horizontally only when 计----- appears after its first
                     ' character; a match at position 0 stays left-aligned. Text wider than the
                     ' column is aligned to the top so wrapped lines start at the row's top edge.
-                    PrintString(e, tmpS3, pfont, psolidbrush, CFX, Y2To, CAX - CFX, Hang_gao, IIf(.Fields("摘要").Value.ToString.IndexOf("计-----") > 0, StringAlignment.Center, StringAlignment.Near), IIf(g.MeasureString(tmpS3, pfont).Width > CAX - CFX, StringAlignment.Near, StringAlignment.Center))
+                    PrintString(e, pSummary, pfont, psolidbrush, CFX, Y2To, CAX - CFX, Hang_gao, IIf(.Fields("摘要").Value.ToString.IndexOf("计-----") > 0, StringAlignment.Center, StringAlignment.Near), IIf(g.MeasureString(pSummary, pfont).Width > CAX - CFX, StringAlignment.Near, StringAlignment.Center))
                     ' A zero amount prints blank. Example: 1234.5 prints as 1,234.50.
                     PrintString(e, IIf(.Fields("借方金额").Value = 0, "", Format(.Fields("借方金额").Value, "#,##0.00")), pfont, psolidbrush, CAX, Y2To, CBX - CAX, Hang_gao, StringAlignment.Far, StringAlignment.Center)
                     PrintString(e, IIf(.Fields("贷方金额").Value = 0, "", Format(.Fields("贷方金额").Value, "#,##0.00")), pfont, psolidbrush, CBX, Y2To, CCX - CBX, Hang_gao, StringAlignment.Far, StringAlignment.Center)
@@ -284,8 +284,8 @@ Partial Public Class Form1
                     PrintString(e, Format(.Fields("月份").Value, "#"), pfont, psolidbrush, LieAX, Y2To, lieBX - LieAX, Hang_gao, StringAlignment.Center, StringAlignment.Center)
                     PrintString(e, Format(.Fields("日期").Value, "#"), pfont, psolidbrush, lieBX, Y2To, CHX - lieBX, Hang_gao, StringAlignment.Center, StringAlignment.Center)
                     PrintString(e, .Fields("凭证号").Value, pfont, psolidbrush, CHX, Y2To, CFX - CHX, Hang_gao, StringAlignment.Center, StringAlignment.Center)
-                    tmpS3 = .Fields("摘要").Value
-                    PrintString(e, tmpS3, pfont, psolidbrush, CFX, Y2To, CAX - CFX, Hang_gao, IIf(.Fields("摘要").Value.ToString.IndexOf("计-----") > 0, StringAlignment.Center, StringAlignment.Near), IIf(g.MeasureString(tmpS3, pfont).Width > CAX - CFX, StringAlignment.Near, StringAlignment.Center))
+                    pSummary = .Fields("摘要").Value
+                    PrintString(e, pSummary, pfont, psolidbrush, CFX, Y2To, CAX - CFX, Hang_gao, IIf(.Fields("摘要").Value.ToString.IndexOf("计-----") > 0, StringAlignment.Center, StringAlignment.Near), IIf(g.MeasureString(pSummary, pfont).Width > CAX - CFX, StringAlignment.Near, StringAlignment.Center))
                     PrintString(e, IIf(.Fields("单价").Value = 0, "", Format(.Fields("单价").Value, "#,##0.00")), pfont, psolidbrush, CAX, Y2To, CBX - CAX, Hang_gao, StringAlignment.Far, StringAlignment.Center)
                     ' The number of quantity decimals comes from TextBox21. Example: 3 gives the
                     ' format 0.000, so 2.5 prints as 2.500. With 0 decimals the format is just 0,
