@@ -14,17 +14,17 @@ Partial Public Class Form1
         Dim mainsql(22) As String
         Dim wcs As Integer
         Dim dxs As Integer
-        Dim jfs As Integer
+        Dim qym As Integer
         Dim me_t As Integer
         Dim xh_t As Integer
         Dim km_t As Integer
         Dim yf As Integer
-        Dim ye_y As Integer
+        Dim syf As Integer
         Dim ev_dxs As Integer
         Dim strsql As String
-        Dim jfjq As String
-        Dim ye As Integer
-        Dim hsxms As Integer
+        Dim kmbm As String
+        Dim zhs As Integer
+        Dim pz_t As Integer
         Dim e1 As Double
         Dim e2 As Double
         Dim jcje As Double
@@ -42,11 +42,11 @@ Partial Public Class Form1
         Dim s1_n As Double
         Dim s2_n As Double
         Dim xh_j As Integer
-        Dim jfye As String
-        Dim blank As String
+        Dim qcfx As String
+        Dim qcyf As String
         Dim yed As String
-        Dim kmxz As Date
-        Dim ye1 As Integer
+        Dim qysj As Date
+        Dim qsxh As Integer
         strsql = ""
         yed = ""
         DW_BM = ComboBox1.Text.Substring(0, 3)
@@ -87,7 +87,7 @@ Partial Public Class Form1
             .Close()
         End With
         wcs = 0
-        hsxms = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[GL_accvouch]')").Fields(0).Value
+        pz_t = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[GL_accvouch]')").Fields(0).Value
         me_t = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[GL_accass]')").Fields(0).Value
         km_t = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[code]')").Fields(0).Value
         xh_t = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[GL_accsum]')").Fields(0).Value
@@ -176,20 +176,20 @@ Partial Public Class Form1
         ProgressBar1.Value = 0
 
         DBA.Execute("delete from mxz where 单位编码='" & DW_BM & "' and 年度=" & KJND)
-        kmxz = DB.Execute("SELECT [cAcc_Id],[iYear],[dSubSysUsed] FROM [UFSystem].[dbo].[UA_Account_sub] where iYear=9999 and cSub_Id='gl' and  cAcc_Id='" & DW_BM & "'").Fields("dSubSysUsed").Value
-        jfye = ""
+        qysj = DB.Execute("SELECT [cAcc_Id],[iYear],[dSubSysUsed] FROM [UFSystem].[dbo].[UA_Account_sub] where iYear=9999 and cSub_Id='gl' and  cAcc_Id='" & DW_BM & "'").Fields("dSubSysUsed").Value
+        qcfx = ""
         xh_j = 1
         dxs = 1
-        jfjq = ""
-        ye = 0
-        ye1 = 1
-        jfs = 1
+        kmbm = ""
+        zhs = 0
+        qsxh = 1
+        qym = 1
         ev_dxs = 1
 
-        If Year(kmxz) <> KJND Then
-            blank = "1"
+        If Year(qysj) <> KJND Then
+            qcyf = "1"
         Else
-            blank = Month(kmxz) & ""
+            qcyf = Month(qysj) & ""
         End If
 
         Rec.Open("select * from kmts where 单位编码='" & DW_BM & "' and 年度=" & KJND & " order by 科目编码,部门编码,个人编码,客户编码,供应商编码,大类编码,项目编码", DBA, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -201,12 +201,12 @@ Partial Public Class Form1
             yj = IIf(Len(Rec.Fields("供应商编码").Value & "") > 0, True, False)
             xx = IIf(Len(Rec.Fields("客户编码").Value & "") > 0, True, False)
             xm = IIf(Len(Rec.Fields("项目编码").Value & "") > 0, True, False)
-            ye1 = xh_j
-            jfs = dxs
+            qsxh = xh_j
+            qym = dxs
             ev_dxs = dxs
-            jfjq = Rec.Fields("科目编码").Value
+            kmbm = Rec.Fields("科目编码").Value
             If fzbz Then
-                RecA.Open("select sum(mb) mb,sum(nb_s) nb_s from GL_accass where iperiod=" & blank & " and ccode='" & Rec.Fields("科目编码").Value & "'" & _
+                RecA.Open("select sum(mb) mb,sum(nb_s) nb_s from GL_accass where iperiod=" & qcyf & " and ccode='" & Rec.Fields("科目编码").Value & "'" & _
                     IIf(dw, " and isnull(cdept_id,'')='" & Rec.Fields("部门编码").Value & "'", "") & _
                     IIf(gr, " and isnull(cperson_id,'')='" & Rec.Fields("个人编码").Value & "'", "") & _
                     IIf(xx, " and isnull(ccus_id,'')='" & Rec.Fields("客户编码").Value & "'", "") & _
@@ -222,7 +222,7 @@ Partial Public Class Form1
                     s2 = 0
                 End If
                 RecA.Close()
-                RecA.Open("select cbegind_c mb from GL_accass where iperiod=" & blank & _
+                RecA.Open("select cbegind_c mb from GL_accass where iperiod=" & qcyf & _
                 " and ccode='" & Rec.Fields("科目编码").Value & "'" & _
                 IIf(dw, " and isnull(cdept_id,'')='" & Rec.Fields("部门编码").Value & "'", "") & _
                 IIf(gr, " and isnull(cperson_id,'')='" & Rec.Fields("个人编码").Value & "'", "") & _
@@ -232,14 +232,14 @@ Partial Public Class Form1
                 " and isnull(citem_id,'')='" & Rec.Fields("项目编码").Value & "'", "") _
                 , DB, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockReadOnly)
                 If RecA.RecordCount > 0 Then
-                    jfye = IIf(IsDBNull(RecA.Fields(0).Value), "", RecA.Fields(0).Value)
+                    qcfx = IIf(IsDBNull(RecA.Fields(0).Value), "", RecA.Fields(0).Value)
                 Else
-                    jfye = ""
+                    qcfx = ""
                 End If
                 RecA.Close()
             Else
 
-                RecA.Open("select sum(mb) mb,sum(nb_s) nb_s from GL_accsum where iperiod=" & blank & " and ccode='" & Rec.Fields("科目编码").Value & "'", DB, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockReadOnly)
+                RecA.Open("select sum(mb) mb,sum(nb_s) nb_s from GL_accsum where iperiod=" & qcyf & " and ccode='" & Rec.Fields("科目编码").Value & "'", DB, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockReadOnly)
                 If RecA.RecordCount > 0 Then
                     s1 = IIf(IsDBNull(RecA.Fields(0).Value), 0, RecA.Fields(0).Value)
                     s2 = IIf(IsDBNull(RecA.Fields(1).Value), 0, RecA.Fields(1).Value)
@@ -248,19 +248,19 @@ Partial Public Class Form1
                     s2 = 0
                 End If
                 RecA.Close()
-                RecA.Open("select cbegind_c mb from GL_accsum where iperiod=" & blank & " and ccode='" & Rec.Fields("科目编码").Value & "'", DB, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockReadOnly)
+                RecA.Open("select cbegind_c mb from GL_accsum where iperiod=" & qcyf & " and ccode='" & Rec.Fields("科目编码").Value & "'", DB, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockReadOnly)
 
                 If RecA.RecordCount > 0 Then
-                    jfye = IIf(IsDBNull(RecA.Fields(0).Value), "", RecA.Fields(0).Value) & ""
+                    qcfx = IIf(IsDBNull(RecA.Fields(0).Value), "", RecA.Fields(0).Value) & ""
                 Else
-                    jfye = ""
+                    qcfx = ""
                 End If
                 RecA.Close()
             End If
             If s1 <> 0 Then
                 DBA.Execute("insert into mxz (单位编码,打印方向,行数,样式,序号,页号,科目编码,个人,年度,月份,日期,凭证号,摘要,借方数量,借方金额,贷方数量,贷方金额,方向,结存数量,余额,单价,结存单价)" & _
                             " values('" & DW_BM & "','" & Rec.Fields("打印方向").Value & "'," & Rec.Fields("行数").Value & ",'" & Rec.Fields("样式").Value & "'," & xh_j & "," & dxs & ",'" & Rec.Fields("科目编码").Value & "','" & Replace(Rec.Fields("辅助名称").Value & "", "'", "''") & "'," & KJND & ",0,0,'','上年结转',0,0,0,0,'" & _
-                            jfye & "'," & s2 & "," & s1 & ",0," & IIf(s2 = 0, "0", Math.Round(s1 / s2, 2)) & ")")
+                            qcfx & "'," & s2 & "," & s1 & ",0," & IIf(s2 = 0, "0", Math.Round(s1 / s2, 2)) & ")")
                 Rec.Fields("起始序号").Value = xh_j
                 xh_j = xh_j + 1
 
@@ -276,7 +276,7 @@ Partial Public Class Form1
             mainsql(5) = IIf(gr, "and isnull(cperson_id,'')='" & Rec.Fields("个人编码").Value & "' ", "")
             mainsql(6) = IIf(xx, "and isnull(ccus_id,'')='" & Rec.Fields("客户编码").Value & "' ", "")
             mainsql(7) = IIf(yj, "and isnull(csup_id,'')='" & Rec.Fields("供应商编码").Value & "' ", "")
-            mainsql(8) = IIf(hsxms = 1, " and iyear=" & KJND, " ") & _
+            mainsql(8) = IIf(pz_t = 1, " and iyear=" & KJND, " ") & _
                         "order by iperiod,ino_id,inid "
             strsql = ""
             For x = 0 To 8
@@ -293,17 +293,17 @@ Partial Public Class Form1
             s2_n = 0
             s3 = 0
             If Rec.Fields("科目性质").Value <> 0 Then
-                If jfye = "贷" Then
+                If qcfx = "贷" Then
                     s1 = s1 * -1
                     s2 = s2 * -1
                 End If
             Else
-                If jfye = "借" Then
+                If qcfx = "借" Then
                     s1 = s1 * -1
                     s2 = s2 * -1
                 End If
             End If
-            ye_y = 0
+            syf = 0
             RecA.Open(strsql, DB, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockReadOnly)
             Do While Not RecA.EOF
                 yf = RecA.Fields("月份").Value
@@ -349,41 +349,41 @@ Partial Public Class Form1
                 End If
 
                 DBA.Execute("insert into mxz (单位编码,打印方向,行数,样式,序号,页号,科目编码,个人,年度,月份,日期,凭证号,摘要,借方数量,借方金额,贷方数量,贷方金额,方向,结存数量,余额,单价,结存单价)" & _
-                " values('" & DW_BM & "','" & Rec.Fields("打印方向").Value & "'," & Rec.Fields("行数").Value & ",'" & Rec.Fields("样式").Value & "'," & xh_j & "," & dxs & ",'" & jfjq & "',''," & KJND & "," & yf & "," & RecA.Fields("日期").Value & ",'" & RecA.Fields("记").Value & "-" & Format(RecA.Fields("凭证号").Value, "000") & "','" & Replace(RecA.Fields("摘要").Value & "", "'", "''") & "'," & RecA.Fields("借方数量").Value & "," & RecA.Fields("借方金额").Value & "," & RecA.Fields("贷方数量").Value & "," & RecA.Fields("贷方金额").Value & ",'" & _
+                " values('" & DW_BM & "','" & Rec.Fields("打印方向").Value & "'," & Rec.Fields("行数").Value & ",'" & Rec.Fields("样式").Value & "'," & xh_j & "," & dxs & ",'" & kmbm & "',''," & KJND & "," & yf & "," & RecA.Fields("日期").Value & ",'" & RecA.Fields("记").Value & "-" & Format(RecA.Fields("凭证号").Value, "000") & "','" & Replace(RecA.Fields("摘要").Value & "", "'", "''") & "'," & RecA.Fields("借方数量").Value & "," & RecA.Fields("借方金额").Value & "," & RecA.Fields("贷方数量").Value & "," & RecA.Fields("贷方金额").Value & ",'" & _
                 yed & _
                 "'," & s3 & "," & jcje & "," & IIf(sl1 + sl2 = 0, "0", Math.Round((e1 + e2) / (sl1 + sl2), 2)) & "," & IIf(s3 = 0, "0", Math.Round(jcje / s3, 2)) & ")")
                 xh_j = xh_j + 1
-                ye = xh_j - ye1
+                zhs = xh_j - qsxh
                 ev_dxs = dxs
 
-                If ManYe(ye, Rec.Fields("行数").Value) Then
+                If ManYe(zhs, Rec.Fields("行数").Value) Then
                     dxs = dxs + 1
                 End If
-                ye_y = yf
+                syf = yf
                 RecA.MoveNext()
                 If RecA.EOF = False Then
                     yf = RecA.Fields("月份").Value
                 End If
-                If (yf <> ye_y And ye_y <> 0) Or RecA.EOF Then
+                If (yf <> syf And syf <> 0) Or RecA.EOF Then
                     DBA.Execute("insert into mxz (单位编码,打印方向,行数,样式,序号,页号,科目编码,个人,年度,月份,日期,凭证号,摘要,借方数量,借方金额,贷方数量,贷方金额,方向,结存数量,余额,单价,结存单价)" & _
-                " values('" & DW_BM & "','" & Rec.Fields("打印方向").Value & "'," & Rec.Fields("行数").Value & ",'" & Rec.Fields("样式").Value & "'," & xh_j & "," & dxs & ",'" & jfjq & "',''," & KJND & "," & ye_y & "," & 0 & ",'" & "" & "','" & "-----" & ye_y & "月份月计-----" & "'," & s1_y & "," & e1_y & "," & s2_y & "," & e2_y & ",'" & yed & _
+                " values('" & DW_BM & "','" & Rec.Fields("打印方向").Value & "'," & Rec.Fields("行数").Value & ",'" & Rec.Fields("样式").Value & "'," & xh_j & "," & dxs & ",'" & kmbm & "',''," & KJND & "," & syf & "," & 0 & ",'" & "" & "','" & "-----" & syf & "月份月计-----" & "'," & s1_y & "," & e1_y & "," & s2_y & "," & e2_y & ",'" & yed & _
                 "'," & s3 & "," & jcje & "," & IIf(s1_y + s2_y = 0, "0", Math.Round(((e1_y + e2_y) / (s1_y + s2_y)), 2)) & "," & IIf(s3 = 0, "0", Math.Round(jcje / s3, 2)) & ")")
                     xh_j = xh_j + 1
-                    ye = xh_j - ye1
+                    zhs = xh_j - qsxh
                     ev_dxs = dxs
 
-                    If ManYe(ye, Rec.Fields("行数").Value) Then
+                    If ManYe(zhs, Rec.Fields("行数").Value) Then
                         dxs = dxs + 1
 
                     End If
                     DBA.Execute("insert into mxz (单位编码,打印方向,行数,样式,序号,页号,科目编码,个人,年度,月份,日期,凭证号,摘要,借方数量,借方金额,贷方数量,贷方金额,方向,结存数量,余额,单价,结存单价)" & _
-                " values('" & DW_BM & "','" & Rec.Fields("打印方向").Value & "'," & Rec.Fields("行数").Value & ",'" & Rec.Fields("样式").Value & "'," & xh_j & "," & dxs & ",'" & jfjq & "',''," & KJND & "," & ye_y & "," & 0 & ",'" & "" & "','" & "-----" & ye_y & "月份累计-----" & "'," & s1_n & "," & e1_n & "," & s2_n & "," & e2_n & ",'" & yed & _
+                " values('" & DW_BM & "','" & Rec.Fields("打印方向").Value & "'," & Rec.Fields("行数").Value & ",'" & Rec.Fields("样式").Value & "'," & xh_j & "," & dxs & ",'" & kmbm & "',''," & KJND & "," & syf & "," & 0 & ",'" & "" & "','" & "-----" & syf & "月份累计-----" & "'," & s1_n & "," & e1_n & "," & s2_n & "," & e2_n & ",'" & yed & _
                 "'," & s3 & "," & jcje & "," & IIf(s1_n + s2_n = 0, "0", Math.Round(((e1_n + e2_n) / (s1_n + s2_n)), 2)) & "," & IIf(s3 = 0, "0", Math.Round(jcje / s3, 2)) & ")")
                     xh_j = xh_j + 1
-                    ye = xh_j - ye1
+                    zhs = xh_j - qsxh
                     ev_dxs = dxs
 
-                    If ManYe(ye, Rec.Fields("行数").Value) Then
+                    If ManYe(zhs, Rec.Fields("行数").Value) Then
                         dxs = dxs + 1
 
                     End If
@@ -402,10 +402,10 @@ Partial Public Class Form1
             If ev_dxs = dxs Then
                 dxs = dxs + 1
             End If
-            ye = xh_j - ye1
-            Rec.Fields("条数").Value = ye
-            Rec.Fields("起始序号").Value = ye1
-            Rec.Fields("起页码").Value = jfs
+            zhs = xh_j - qsxh
+            Rec.Fields("条数").Value = zhs
+            Rec.Fields("起始序号").Value = qsxh
+            Rec.Fields("起页码").Value = qym
             Rec.Fields("止页码").Value = ev_dxs
             Rec.Update()
             Rec.MoveNext()
