@@ -58,36 +58,30 @@ Partial Public Class Form1
 
         If RadioButton1.Checked = True Then
             RecA.Open("select DISTINCT 页号 from mxz where 页号 mod 2=1 and 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
-            Rec = RecA
             ' The static cursor makes RecordCount known up front. AbsolutePosition is 1-based,
             ' hence the - 1. With no rows, pYe becomes an empty array.
-            ReDim pYe(Rec.RecordCount - 1)
-            Do Until Rec.EOF
-                pYe(Rec.AbsolutePosition - 1) = Rec.Fields("页号").Value
-                Rec.MoveNext()
+            ReDim pYe(RecA.RecordCount - 1)
+            Do Until RecA.EOF
+                pYe(RecA.AbsolutePosition - 1) = RecA.Fields("页号").Value
+                RecA.MoveNext()
             Loop
-            Rec.Close()
-            Rec = Nothing
+            RecA.Close()
         ElseIf RadioButton2.Checked = True Then
             RecA.Open("select DISTINCT 页号 from mxz where 页号 mod 2=0 and 单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
-            Rec = RecA
-            ReDim pYe(Rec.RecordCount - 1)
-            Do Until Rec.EOF
-                pYe(Rec.AbsolutePosition - 1) = Rec.Fields("页号").Value
-                Rec.MoveNext()
+            ReDim pYe(RecA.RecordCount - 1)
+            Do Until RecA.EOF
+                pYe(RecA.AbsolutePosition - 1) = RecA.Fields("页号").Value
+                RecA.MoveNext()
             Loop
-            Rec.Close()
-            Rec = Nothing
+            RecA.Close()
         ElseIf RadioButton4.Checked = True Then
             RecA.Open("select DISTINCT 页号 from mxz where  单位编码='" & Replace(Pdwbm, "'", "''") & "' and 年度=" & Pkjnd & "", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
-            Rec = RecA
-            ReDim pYe(Rec.RecordCount - 1)
-            Do Until Rec.EOF
-                pYe(Rec.AbsolutePosition - 1) = Rec.Fields("页号").Value
-                Rec.MoveNext()
+            ReDim pYe(RecA.RecordCount - 1)
+            Do Until RecA.EOF
+                pYe(RecA.AbsolutePosition - 1) = RecA.Fields("页号").Value
+                RecA.MoveNext()
             Loop
-            Rec.Close()
-            Rec = Nothing
+            RecA.Close()
         ElseIf RadioButton3.Checked = True Then
             ' Full-width comma and dash become ASCII and spaces are dropped, so "1，3－5" becomes
             ' "1,3-5". That input yields pYe = {1, 3, 4, 5}.
@@ -187,41 +181,39 @@ Partial Public Class Form1
             sSql = "SELECT DISTINCT b.ccode,b.ccode_name,b.bdept ,b.bperson,b.bcus,b.bsup,b.bitem FROM GL_accsum as a left join code as b on(a.ccode=b.ccode ) where b.bend = 1 " & IIf(a1 = 1, " and a.iyear=" & KJND, "") & "" & IIf(a2 = 1, " and b.iyear=" & KJND, "") & " order by b.ccode"
 
             RecB.Open(sSql, DB, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
-            Dim Rec As Recordset = RecB
             DGV1.Rows.Clear()
-            ProgressBar1.Maximum = Rec.RecordCount
-            Do Until Rec.EOF
+            ProgressBar1.Maximum = RecB.RecordCount
+            Do Until RecB.EOF
                 DGV1.Rows.Add()
-                Fkmmc = KMMC(Rec.Fields("ccode").Value)
+                Fkmmc = KMMC(RecB.Fields("ccode").Value)
                 ' The KMMC result must contain "§". Without it, Split(...)(1) raises an error that
                 ' the Catch turns into a message and closes the form.
                 Fkmdm = Split(Fkmmc, "§")(0)
                 Fkmsx = Split(Fkmmc, "§")(1)
-                DGV1(0, Rec.AbsolutePosition - 1).Value = Fkmdm & "(" & Rec.Fields("ccode").Value & ")"
+                DGV1(0, RecB.AbsolutePosition - 1).Value = Fkmdm & "(" & RecB.Fields("ccode").Value & ")"
                 ' The tag keeps the raw account code and the part after "§", joined again by "§".
-                DGV1(0, Rec.AbsolutePosition - 1).Tag = Rec.Fields("ccode").Value & "§" & Fkmsx
+                DGV1(0, RecB.AbsolutePosition - 1).Tag = RecB.Fields("ccode").Value & "§" & Fkmsx
 
-                DGV1(1, Rec.AbsolutePosition - 1).Value = IIf(Rec.Fields("bdept").Value, "是", "")
+                DGV1(1, RecB.AbsolutePosition - 1).Value = IIf(RecB.Fields("bdept").Value, "是", "")
                 ' The tag copies the initial flag so a double-click can tell which flag cells may
                 ' be toggled.
-                DGV1(1, Rec.AbsolutePosition - 1).Tag = IIf(Rec.Fields("bdept").Value, "是", "")
-                DGV1(2, Rec.AbsolutePosition - 1).Value = IIf(Rec.Fields("bperson").Value, "是", "")
-                DGV1(2, Rec.AbsolutePosition - 1).Tag = IIf(Rec.Fields("bperson").Value, "是", "")
-                DGV1(3, Rec.AbsolutePosition - 1).Value = IIf(Rec.Fields("bcus").Value, "是", "")
-                DGV1(3, Rec.AbsolutePosition - 1).Tag = IIf(Rec.Fields("bcus").Value, "是", "")
-                DGV1(4, Rec.AbsolutePosition - 1).Value = IIf(Rec.Fields("bsup").Value, "是", "")
-                DGV1(4, Rec.AbsolutePosition - 1).Tag = IIf(Rec.Fields("bsup").Value, "是", "")
-                DGV1(5, Rec.AbsolutePosition - 1).Value = IIf(Rec.Fields("bitem").Value, "是", "")
-                DGV1(5, Rec.AbsolutePosition - 1).Tag = IIf(Rec.Fields("bitem").Value, "是", "")
+                DGV1(1, RecB.AbsolutePosition - 1).Tag = IIf(RecB.Fields("bdept").Value, "是", "")
+                DGV1(2, RecB.AbsolutePosition - 1).Value = IIf(RecB.Fields("bperson").Value, "是", "")
+                DGV1(2, RecB.AbsolutePosition - 1).Tag = IIf(RecB.Fields("bperson").Value, "是", "")
+                DGV1(3, RecB.AbsolutePosition - 1).Value = IIf(RecB.Fields("bcus").Value, "是", "")
+                DGV1(3, RecB.AbsolutePosition - 1).Tag = IIf(RecB.Fields("bcus").Value, "是", "")
+                DGV1(4, RecB.AbsolutePosition - 1).Value = IIf(RecB.Fields("bsup").Value, "是", "")
+                DGV1(4, RecB.AbsolutePosition - 1).Tag = IIf(RecB.Fields("bsup").Value, "是", "")
+                DGV1(5, RecB.AbsolutePosition - 1).Value = IIf(RecB.Fields("bitem").Value, "是", "")
+                DGV1(5, RecB.AbsolutePosition - 1).Tag = IIf(RecB.Fields("bitem").Value, "是", "")
 
-                DGV1(6, Rec.AbsolutePosition - 1).Value = "纵向"
-                DGV1(7, Rec.AbsolutePosition - 1).Value = "金额式"
+                DGV1(6, RecB.AbsolutePosition - 1).Value = "纵向"
+                DGV1(7, RecB.AbsolutePosition - 1).Value = "金额式"
 
-                ProgressBar1.Value = Rec.AbsolutePosition
-                Rec.MoveNext()
+                ProgressBar1.Value = RecB.AbsolutePosition
+                RecB.MoveNext()
             Loop
-            Rec.Close()
-            Rec = Nothing
+            RecB.Close()
             DB.Close()
             Panel1.Visible = True
         Catch ex As Exception
