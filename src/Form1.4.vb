@@ -165,20 +165,20 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button10_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button10.Click
-        Dim sSql, Fkmdm, Fkmmc, Fkmsx As String
+        Dim sSql, Fkmqc, Fkmmc, Fkmsx As String
         Try
             Fkmmc = ""
-            Fkmdm = ""
+            Fkmqc = ""
             Fkmsx = ""
             DB.ConnectionString = "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=" + TextBox2.Text.Trim + ";Pwd=" + TextBox3.Text.Trim + ";Initial Catalog=" + ComboBox2.Text + ";Data Source=" + TextBox1.Text.Trim
             DB.Open()
             ' Each count is 1 only when the table has an iyear column. The year filter below is
             ' added only for the tables that have it.
-            Dim a2 As Integer = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[code]')").Fields(0).Value
-            Dim a1 As Integer = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[GL_accsum]')").Fields(0).Value
+            Dim km_t As Integer = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[code]')").Fields(0).Value
+            Dim xh_t As Integer = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[GL_accsum]')").Fields(0).Value
             ' bend = 1 keeps leaf accounts only. DISTINCT collapses the many GL_accsum rows per
             ' account into one.
-            sSql = "SELECT DISTINCT b.ccode,b.ccode_name,b.bdept ,b.bperson,b.bcus,b.bsup,b.bitem FROM GL_accsum as a left join code as b on(a.ccode=b.ccode ) where b.bend = 1 " & IIf(a1 = 1, " and a.iyear=" & KJND, "") & "" & IIf(a2 = 1, " and b.iyear=" & KJND, "") & " order by b.ccode"
+            sSql = "SELECT DISTINCT b.ccode,b.ccode_name,b.bdept ,b.bperson,b.bcus,b.bsup,b.bitem FROM GL_accsum as a left join code as b on(a.ccode=b.ccode ) where b.bend = 1 " & IIf(xh_t = 1, " and a.iyear=" & KJND, "") & "" & IIf(km_t = 1, " and b.iyear=" & KJND, "") & " order by b.ccode"
 
             RecB.Open(sSql, DB, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockReadOnly)
             DGV1.Rows.Clear()
@@ -188,9 +188,9 @@ Partial Public Class Form1
                 Fkmmc = KMMC(RecB.Fields("ccode").Value)
                 ' The KMMC result must contain "§". Without it, Split(...)(1) raises an error that
                 ' the Catch turns into a message and closes the form.
-                Fkmdm = Split(Fkmmc, "§")(0)
+                Fkmqc = Split(Fkmmc, "§")(0)
                 Fkmsx = Split(Fkmmc, "§")(1)
-                DGV1(0, RecB.AbsolutePosition - 1).Value = Fkmdm & "(" & RecB.Fields("ccode").Value & ")"
+                DGV1(0, RecB.AbsolutePosition - 1).Value = Fkmqc & "(" & RecB.Fields("ccode").Value & ")"
                 ' The tag keeps the raw account code and the part after "§", joined again by "§".
                 DGV1(0, RecB.AbsolutePosition - 1).Tag = RecB.Fields("ccode").Value & "§" & Fkmsx
 
