@@ -159,17 +159,17 @@ Partial Public Class Form1
         TabControl1.SelectedIndex = CInt(ma.GetINI("OptionThree", "首先显示的页", "", strFileName))
     End Sub
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
-        Dim tmpS As String = ComboBox4.Text.Substring(0, 3).Replace("'", "''")
-        Dim tmpN As String = ComboBox3.Text
+        Dim sDwbm As String = ComboBox4.Text.Substring(0, 3).Replace("'", "''")
+        Dim sKjnd As String = ComboBox3.Text
 
-        If tmpN = "" Then Exit Sub
-        If Not IsNumeric(tmpN) Then Exit Sub
+        If sKjnd = "" Then Exit Sub
+        If Not IsNumeric(sKjnd) Then Exit Sub
         DBA.BeginTrans()
-        RecA.Open("delete from kjnd where 单位编码='" + tmpS + "' and 会计年度=" + tmpN, DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        RecA.Open("delete from kmts where 单位编码='" + tmpS + "' and 年度=" + tmpN, DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        RecA.Open("delete from mxz where 单位编码='" + tmpS + "' and 年度=" + tmpN, DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        If DBA.Execute("select count(*) from kjnd where 单位编码='" + tmpS + "'").Fields(0).Value = 0 Then
-            RecA.Open("delete from dwmc where 单位编码='" + tmpS + "'", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        RecA.Open("delete from kjnd where 单位编码='" + sDwbm + "' and 会计年度=" + sKjnd, DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        RecA.Open("delete from kmts where 单位编码='" + sDwbm + "' and 年度=" + sKjnd, DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        RecA.Open("delete from mxz where 单位编码='" + sDwbm + "' and 年度=" + sKjnd, DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        If DBA.Execute("select count(*) from kjnd where 单位编码='" + sDwbm + "'").Fields(0).Value = 0 Then
+            RecA.Open("delete from dwmc where 单位编码='" + sDwbm + "'", DBA, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         End If
         DBA.CommitTrans()
 
