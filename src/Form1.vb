@@ -12,7 +12,6 @@ Partial Public Class Form1
         Dim kssj As Date
         Dim kms As String = ""
         Dim mainsql(22) As String
-        Dim wcs As Integer
         Dim dxs As Integer
         Dim qym As Integer
         Dim me_t As Integer
@@ -86,7 +85,6 @@ Partial Public Class Form1
             .Update()
             .Close()
         End With
-        wcs = 0
         pz_t = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[GL_accvouch]')").Fields(0).Value
         me_t = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[GL_accass]')").Fields(0).Value
         km_t = DB.Execute("select count(1) from syscolumns where [name]='iyear' and [id]=object_id('[code]')").Fields(0).Value
