@@ -212,6 +212,22 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub PrintKeepsEveryPageOfALandscapeAccountWhole()
+        Dim F As Form1 = LoadAccounts()
+        DoubleClick(F, 6, 0)
+        F.TextBox20.Text = "5"
+        F.Button2.PerformClick()
+        F.TabControl1.SelectedIndex = 2
+        Application.DoEvents()
+        Choose(F, F.RadioButton3, "1-2")
+        Dim Text As String = NextPrintout(Sub() F.Button6.PerformClick())
+        ' A landscape first page: the second comes out whole, with its page number and its balance.
+        Assert.Contains("页号：1 / 11", Text)
+        Assert.Contains("页号：2 / 11", Text)
+        Assert.Contains("6,900.00", Text)
+    End Sub
+
+    <Fact>
     Public Sub LargeAmountsKeepTheirCentsThroughImportAndPrint()
         File.AppendAllText(Path.Combine(Server, "UFDATA_001_2015.sql"), "insert into GL_accvouch values (2015, '1001', 3, '2015-03-10', '记', 4, 1, '大额收款', 0, 2345678.91, 0, 0, null, 1, null, null, null, null, null, null);")
         Dim F As Form1 = ImportAndChoose()
