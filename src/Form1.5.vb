@@ -161,6 +161,7 @@ Partial Public Class Form1
 
 
         If MsgBox("确实要打印『" & ComboBox4.Text.Split(" ")(1) & "』的明细账目录吗", vbYesNo) = vbYes Then
+            MuLu()
             pYeHao = 1
             pYeHaoTo = Val(DBA.Execute("select max(页号) from MuLu where 单位编码='" & SqlText(Pdwbm) & "' and 年度=" & Pkjnd & "").Fields(0).Value & "")
 

@@ -275,6 +275,15 @@ Public Class PrintTests
     End Sub
 
     <Fact>
+    Public Sub ContentsPrintedWithoutAPreviewAreBuiltFirst()
+        Dim F As Form1 = ImportAndChoose()
+        Answer = DialogResult.Yes
+        Dim Text As String = NextPrintout(Sub() F.Button8.PerformClick())
+        Assert.Matches("应收账款\(1122\) +4\n", Text)
+        Assert.Matches("管理费用\(6602\) +11\n", Text)
+    End Sub
+
+    <Fact>
     Public Sub LayoutDefaultsComeBackAndShapeThePrintout()
         Dim F As Form1 = ImportAndChoose()
         Choose(F, F.RadioButton3, "1")
